@@ -1,0 +1,40 @@
+using System;
+using System.Runtime.InteropServices;
+
+internal class MyString
+{
+	private unsafe sbyte* pAStr;
+
+	/// <summary>
+	/// Copies the string into a native null-terminated ANSI buffer; on any exception pAStr stays
+	/// null.
+	/// </summary>
+	public unsafe MyString(string str)
+	{
+		this.pAStr = null;
+		try
+		{
+			IntPtr hGlobal = Marshal.StringToHGlobalAnsi(str);
+			IntPtr value = hGlobal;
+			IntPtr ansiPtr = value;
+			sbyte* ptr = (sbyte*)ansiPtr.ToPointer();
+			int length = (int)Module.strlen(ptr);
+			sbyte* buffer = (sbyte*)Module.@new((uint)(length + 1));
+			this.pAStr = buffer;
+			Module.strcpy(this.pAStr, ptr);
+			Marshal.FreeHGlobal(ansiPtr);
+		}
+		catch (Exception)
+		{
+		}
+	}
+
+	/// <summary>
+	/// May return null when construction failed.
+	/// </summary>
+	public unsafe sbyte* GetAnsiCharArray()
+	{
+		sbyte* result = this.pAStr;
+		return result;
+	}
+}
