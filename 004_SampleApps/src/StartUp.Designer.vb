@@ -33,6 +33,8 @@ Partial Public Class StartUp
     Friend WithEvents lnkImageLayer As System.Windows.Forms.LinkLabel
     Friend WithEvents cmdClose As System.Windows.Forms.Button
     Friend WithEvents lnkGeoCoder As System.Windows.Forms.LinkLabel
+    Friend WithEvents lnkSimpleSample As System.Windows.Forms.LinkLabel
+    Friend WithEvents lnkZooming As System.Windows.Forms.LinkLabel
     Friend WithEvents PictureBox1 As System.Windows.Forms.PictureBox
 
     'NOTE: The following procedure is required by the Windows Form Designer
@@ -53,6 +55,8 @@ Partial Public Class StartUp
         Me.lnkThresholds = New System.Windows.Forms.LinkLabel()
         Me.lnkStreetMap = New System.Windows.Forms.LinkLabel()
         Me.lnkGeoCoder = New System.Windows.Forms.LinkLabel()
+        Me.lnkSimpleSample = New System.Windows.Forms.LinkLabel()
+        Me.lnkZooming = New System.Windows.Forms.LinkLabel()
         Me.grpLayer = New System.Windows.Forms.GroupBox()
         Me.lnkImageLayer = New System.Windows.Forms.LinkLabel()
         Me.lnkShapesFromTable = New System.Windows.Forms.LinkLabel()
@@ -143,9 +147,11 @@ Partial Public Class StartUp
         Me.grpGeometry.Controls.Add(Me.lnkThresholds)
         Me.grpGeometry.Controls.Add(Me.lnkStreetMap)
         Me.grpGeometry.Controls.Add(Me.lnkGeoCoder)
+        Me.grpGeometry.Controls.Add(Me.lnkSimpleSample)
+        Me.grpGeometry.Controls.Add(Me.lnkZooming)
         Me.grpGeometry.Location = New System.Drawing.Point(232, 88)
         Me.grpGeometry.Name = "grpGeometry"
-        Me.grpGeometry.Size = New System.Drawing.Size(208, 176)
+        Me.grpGeometry.Size = New System.Drawing.Size(208, 200)
         Me.grpGeometry.TabIndex = 36
         Me.grpGeometry.TabStop = False
         Me.grpGeometry.Text = "Misc"
@@ -194,6 +200,24 @@ Partial Public Class StartUp
         Me.lnkGeoCoder.TabIndex = 47
         Me.lnkGeoCoder.TabStop = True
         Me.lnkGeoCoder.Text = "GeoCoder"
+        '
+        'lnkSimpleSample
+        '
+        Me.lnkSimpleSample.Location = New System.Drawing.Point(8, 144)
+        Me.lnkSimpleSample.Name = "lnkSimpleSample"
+        Me.lnkSimpleSample.Size = New System.Drawing.Size(104, 16)
+        Me.lnkSimpleSample.TabIndex = 48
+        Me.lnkSimpleSample.TabStop = True
+        Me.lnkSimpleSample.Text = "Simple Sample"
+        '
+        'lnkZooming
+        '
+        Me.lnkZooming.Location = New System.Drawing.Point(8, 168)
+        Me.lnkZooming.Name = "lnkZooming"
+        Me.lnkZooming.Size = New System.Drawing.Size(104, 16)
+        Me.lnkZooming.TabIndex = 49
+        Me.lnkZooming.TabStop = True
+        Me.lnkZooming.Text = "Zooming"
         '
         'grpLayer
         '

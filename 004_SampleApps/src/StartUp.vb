@@ -191,6 +191,16 @@ Partial Public Class StartUp
         sample.ShowDialog()
     End Sub
 
+    Private Sub lnkSimpleSample_LinkClicked(ByVal sender As System.Object, ByVal e As System.Windows.Forms.LinkLabelLinkClickedEventArgs) Handles lnkSimpleSample.LinkClicked
+        Dim sample As New SimpleSample
+        sample.ShowDialog()
+    End Sub
+
+    Private Sub lnkZooming_LinkClicked(ByVal sender As System.Object, ByVal e As System.Windows.Forms.LinkLabelLinkClickedEventArgs) Handles lnkZooming.LinkClicked
+        Dim sample As New ZoomingApp
+        sample.ShowDialog()
+    End Sub
+
     Private Sub lnkUnion_LinkClicked(ByVal sender As System.Object, ByVal e As System.Windows.Forms.LinkLabelLinkClickedEventArgs)
 
     End Sub

@@ -69,7 +69,7 @@ Partial Public Class ValueRenderersApp
                 'allows the mapsuite to draw this area filled with wather like the converted map.
 
                 mSymbolValueCollection1.Add(New SymbolValueRenderer.Value("Lake", New AreaSymbol(New Pen(Color.FromArgb(0, 0, 0, 0)), New SolidBrush(Color.LightSkyBlue))))
-                mSymbolValueCollection1.Add(New SymbolValueRenderer.Value("Lake Dry", New AreaSymbol(New Pen(Color.FromArgb(0, 0, 0, 0)), New TextureBrush(New Bitmap("..\sampledata\Textures\rust pebbles.bmp")))))
+                mSymbolValueCollection1.Add(New SymbolValueRenderer.Value("Lake Dry", New AreaSymbol(New Pen(Color.FromArgb(0, 0, 0, 0)), New TextureBrush(New Bitmap("../sampledata/Textures/rust pebbles.bmp")))))
                 mSymbolValueCollection1.Add(New SymbolValueRenderer.Value("Lake Intermittent", New AreaSymbol(New Pen(Color.FromArgb(0, 0, 0, 0)), New Drawing2D.HatchBrush(Drawing2D.HatchStyle.Percent20, Color.Black, Color.LightSkyBlue))))
                 mSymbolValueCollection1.Add(New SymbolValueRenderer.Value("Reservoir", New AreaSymbol(New Pen(Color.FromArgb(0, 0, 0, 0)), New SolidBrush(Color.SeaGreen))))
                 mSymbolValueCollection1.Add(New SymbolValueRenderer.Value("Reservoir Intermittent", New AreaSymbol(New Pen(Color.FromArgb(0, 0, 0, 0)), New Drawing2D.HatchBrush(Drawing2D.HatchStyle.Percent20, Color.Black, Color.SeaGreen))))
