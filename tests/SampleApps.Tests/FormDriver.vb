@@ -1,0 +1,86 @@
+Imports System.Drawing.Imaging
+Imports System.Reflection
+Imports System.Runtime.InteropServices
+
+''' <summary>
+''' Opens the program's forms as the menu does and works their toolbar, map and links the way a
+''' user's clicks reach them: through the controls' own event methods.
+''' </summary>
+Public Module FormDriver
+
+    ''' <summary>Works from the folder the start command runs in, so that ..\sampledata resolves.</summary>
+    Public Sub UseProgramFolder()
+        Dim folder As New IO.DirectoryInfo(AppDomain.CurrentDomain.BaseDirectory)
+        Do Until IO.Directory.Exists(IO.Path.Combine(folder.FullName, "004_SampleApps"))
+            folder = folder.Parent
+        Loop
+        Environment.CurrentDirectory = IO.Path.Combine(folder.FullName, "004_SampleApps", "src")
+    End Sub
+
+    Public Function Open(Of T As {Form, New})() As T
+        UseProgramFolder()
+        Dim form As New T
+        form.Show()
+        Application.DoEvents()
+        Return form
+    End Function
+
+    Private Sub Raise(ByVal Target As Control, ByVal MethodName As String, ByVal Args As EventArgs)
+        Target.GetType().GetMethod(MethodName, BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(Target, New Object() {Args})
+    End Sub
+
+    Public Sub ClickTool(ByVal Bar As ToolBar, ByVal Text As String)
+        Dim button As ToolBarButton = Bar.Buttons.Cast(Of ToolBarButton)().First(Function(b) b.Text = Text)
+        Raise(Bar, "OnButtonClick", New ToolBarButtonClickEventArgs(button))
+    End Sub
+
+    Public Sub MouseDownAt(ByVal Map As Control, ByVal X As Integer, ByVal Y As Integer)
+        Raise(Map, "OnMouseDown", New MouseEventArgs(MouseButtons.Left, 1, X, Y, 0))
+    End Sub
+
+    Public Sub MouseMoveAt(ByVal Map As Control, ByVal X As Integer, ByVal Y As Integer)
+        Raise(Map, "OnMouseMove", New MouseEventArgs(MouseButtons.None, 0, X, Y, 0))
+    End Sub
+
+    ''' <summary>Clicks a link and returns the form it opened, closing that form again.</summary>
+    Public Function FormOpenedBy(ByVal Link As LinkLabel) As Form
+        Dim opened As Form = Nothing
+        Dim timer As New Timer With {.Interval = 100}
+        AddHandler timer.Tick, Sub()
+                                   For Each f As Form In Application.OpenForms.Cast(Of Form)().ToArray()
+                                       If f IsNot Link.FindForm() Then
+                                           opened = f
+                                           f.Close()
+                                       End If
+                                   Next
+                               End Sub
+        timer.Start()
+        Raise(Link, "OnLinkClicked", New LinkLabelLinkClickedEventArgs(Link.Links(0)))
+        timer.Stop()
+        Return opened
+    End Function
+
+    Private Function Pixels(ByVal Image As Image) As Integer()
+        Dim map As Bitmap = CType(Image, Bitmap)
+        Dim data As BitmapData = map.LockBits(New Rectangle(0, 0, map.Width, map.Height), ImageLockMode.ReadOnly, PixelFormat.Format32bppArgb)
+        Dim values(map.Width * map.Height - 1) As Integer
+        Marshal.Copy(data.Scan0, values, 0, values.Length)
+        map.UnlockBits(data)
+        Return values
+    End Function
+
+    ''' <summary>How many pixels of the image have exactly this colour.</summary>
+    Public Function CountOf(ByVal Image As Image, ByVal Colour As Color) As Integer
+        Dim argb As Integer = Colour.ToArgb()
+        Return Pixels(Image).Count(Function(p) p = argb)
+    End Function
+
+    ''' <summary>The centre of the pixels of this colour.</summary>
+    Public Function CentreOf(ByVal Image As Image, ByVal Colour As Color) As Point
+        Dim argb As Integer = Colour.ToArgb()
+        Dim values() As Integer = Pixels(Image)
+        Dim hits As List(Of Integer) = Enumerable.Range(0, values.Length).Where(Function(i) values(i) = argb).ToList()
+        Return New Point(CInt(hits.Average(Function(i) i Mod Image.Width)), CInt(hits.Average(Function(i) i \ Image.Width)))
+    End Function
+
+End Module

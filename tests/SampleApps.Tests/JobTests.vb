@@ -1,0 +1,161 @@
+Imports SampleApps
+Imports MapSuite.Geometry
+
+''' <summary>One test a job: each demo opened as the menu opens it, its drawn map read back.</summary>
+Public Class JobTests
+
+    <Fact>
+    Public Sub StartUpOpensEachDemoAndCloseEndsTheProgram()
+        Dim menu As StartUp = Open(Of StartUp)()
+        Assert.Equal("Sample Applications", menu.Text)
+        Assert.IsType(Of ValueRenderersApp)(FormOpenedBy(menu.lnkValueRenderer))
+        Assert.IsType(Of ClassBreakRenderersApp)(FormOpenedBy(menu.lnkClassBreakRenderer))
+        Assert.IsType(Of LayerDescriptionApp)(FormOpenedBy(menu.lnkLayerDescription))
+        Assert.IsType(Of BaseSampleApp)(FormOpenedBy(menu.lnkThresholds))
+        Assert.IsType(Of SimpleSample)(FormOpenedBy(menu.lnkSimpleSample))
+        Assert.IsType(Of ZoomingApp)(FormOpenedBy(menu.lnkZooming))
+        menu.cmdClose.PerformClick()
+        Assert.True(menu.IsDisposed)
+    End Sub
+
+    <Fact>
+    Public Sub ValueRendererStylesUtahByFeature()
+        Dim demo As ValueRenderersApp = Open(Of ValueRenderersApp)()
+        Dim map As Image = demo.PictureBox1.Image
+        Assert.True(CountOf(map, Color.Beige) > 10000)
+        ' Lake, Lake Dry (the rust pebbles texture), Reservoir, Dam, Stream and Canal.
+        For Each colour As Color In {Color.LightSkyBlue, Color.Sienna, Color.SeaGreen, Color.Orange, Color.DarkBlue, Color.DarkGreen}
+            Assert.True(CountOf(map, colour) > 0, colour.Name)
+        Next
+        demo.Close()
+    End Sub
+
+    <Fact>
+    Public Sub ClassBreakRendererFillsTheTractsInFiveClasses()
+        Dim demo As ClassBreakRenderersApp = Open(Of ClassBreakRenderersApp)()
+        For Each colour As Color In {Color.LightGoldenrodYellow, Color.LightGreen, Color.LimeGreen, Color.Green, Color.DarkGreen}
+            Assert.True(CountOf(demo.PictureBox1.Image, colour) > 1000, colour.Name)
+        Next
+        demo.Close()
+    End Sub
+
+    <Fact>
+    Public Sub LayerDescriptionDescribesTheCountiesBesideTheirMap()
+        Dim demo As LayerDescriptionApp = Open(Of LayerDescriptionApp)()
+        Dim text As String = demo.txtDescription.Text
+        For Each line As String In {"Name: texascounties", "Records: 34", "    name", "    pop2001", "    AVG_SALE97", "Left: -106", "Right: -94", "Bottom: 26.75"}
+            Assert.Contains(line, text)
+        Next
+        Assert.DoesNotContain("RecID", text)
+        Assert.True(CountOf(demo.PictureBox1.Image, Color.LightGray) > 10000)
+        demo.Close()
+    End Sub
+
+    <Fact>
+    Public Sub ThresholdsBringTheLayersInAsOneZoomsInOnTheStar()
+        Dim demo As BaseSampleApp = Open(Of BaseSampleApp)()
+        Dim first As Image = demo.PictureBox1.Image
+        Assert.True(CountOf(first, Color.LightSkyBlue) > 10000)
+        Assert.True(CountOf(first, Color.LightPink) > 1000)
+        ' At first only the star is red: the highways wait for their band.
+        Assert.InRange(CountOf(first, Color.Red), 1, 200)
+
+        ClickTool(demo.ToolBar1, "ZI")
+        For click As Integer = 1 To 13
+            Dim star As Point = PixelOf(demo.PictureBox1, demo.StatusBar1, New PointR(-97.734, 30.284))
+            MouseDownAt(demo.PictureBox1, star.X, star.Y)
+            If click = 5 Then
+                Assert.True(CountOf(demo.PictureBox1.Image, Color.Red) > 1000)
+                Assert.Equal(0, CountOf(demo.PictureBox1.Image, Color.DarkGreen))
+            End If
+        Next
+        Dim streets As Image = demo.PictureBox1.Image
+        Assert.True(CountOf(streets, Color.DarkGreen) > 100)
+        ' The star is drawn after the layers, at the centre the clicks kept it in.
+        Assert.Equal(Color.Red.ToArgb(), CType(streets, Bitmap).GetPixel(streets.Width \ 2, streets.Height \ 2).ToArgb())
+        demo.Close()
+    End Sub
+
+    <Fact>
+    Public Sub SimpleSampleDrawsTheWorldAndShowsTheMouseInDMS()
+        Dim demo As SimpleSample = Open(Of SimpleSample)()
+        Assert.True(CountOf(demo.PictureBox1.Image, Color.LightGray) > 10000)
+        ' The world layer spans -141 to -35 degrees, so the middle of the map is 88 degrees west.
+        MouseMoveAt(demo.PictureBox1, demo.PictureBox1.Width \ 2, demo.PictureBox1.Height \ 2)
+        Assert.StartsWith("-88°00'00.00""  ", demo.lblXY.Text)
+        demo.Close()
+    End Sub
+
+    <Fact>
+    Public Sub ZoomingZoomsByTheTypedPercentages()
+        Dim demo As ZoomingApp = Open(Of ZoomingApp)()
+        ' Utah spans five degrees across the middle row of the map at every zoom tried here.
+        Dim utahWidth As Integer = StateWidthInMiddleRow(demo.PictureBox1.Image)
+        demo.txtZoomInPct.Text = "50"
+        demo.btnZoom.PerformClick()
+        Assert.Equal(demo.PictureBox1.Width, StateWidthInMiddleRow(demo.PictureBox1.Image))
+        demo.txtZoomOut.Text = "50"
+        demo.btnZoomOut.PerformClick()
+        Assert.InRange(StateWidthInMiddleRow(demo.PictureBox1.Image), utahWidth / 0.75 - 2, utahWidth / 0.75 + 2)
+        demo.Close()
+    End Sub
+
+    Private Function StateWidthInMiddleRow(ByVal Map As Image) As Integer
+        Dim row As Integer = Map.Height \ 2
+        Return Enumerable.Range(0, Map.Width).Count(Function(x) CType(Map, Bitmap).GetPixel(x, row).ToArgb() <> Color.White.ToArgb())
+    End Function
+
+    ''' <summary>The toolbar and status bar every map demo shares, read through one of them.</summary>
+    <Fact>
+    Public Sub ToolbarMovesTheMapAndTheStatusBarReadsTheMouse()
+        Dim demo As ValueRenderersApp = Open(Of ValueRenderersApp)()
+        Dim map As PictureBox = demo.PictureBox1
+        Dim start As PointR = WorldAt(demo, 0, 0)
+        Assert.Matches("^-\d+°\d\d'\d\d\.\d\d""  \d+°", demo.StatusBar1.Panels(0).Text)
+        Assert.Equal("X: 0  Y: 0", demo.StatusBar1.Panels(2).Text)
+
+        ClickTool(demo.ToolBar1, "P Left")
+        Assert.True(WorldAt(demo, 0, 0).X < start.X)
+        ClickTool(demo.ToolBar1, "P Right")
+        ClickTool(demo.ToolBar1, "P Up")
+        Assert.True(WorldAt(demo, 0, 0).Y > start.Y)
+        ClickTool(demo.ToolBar1, "P Down")
+        Assert.Equal(start.X, WorldAt(demo, 0, 0).X, 6)
+        Assert.Equal(start.Y, WorldAt(demo, 0, 0).Y, 6)
+
+        ' ZI, ZO and PAN act on the next click on the map.
+        Dim quarter As PointR = WorldAt(demo, map.Width \ 4, map.Height \ 4)
+        ClickTool(demo.ToolBar1, "PAN")
+        MouseDownAt(map, map.Width \ 4, map.Height \ 4)
+        Assert.Equal(quarter.X, WorldAt(demo, map.Width \ 2, map.Height \ 2).X, 6)
+        Dim width As Double = WorldAt(demo, map.Width, 0).X - WorldAt(demo, 0, 0).X
+        ClickTool(demo.ToolBar1, "ZI")
+        MouseDownAt(map, map.Width \ 2, map.Height \ 2)
+        Assert.Equal(width * 0.6, WorldAt(demo, map.Width, 0).X - WorldAt(demo, 0, 0).X, 6)
+        ClickTool(demo.ToolBar1, "ZO")
+        MouseDownAt(map, map.Width \ 2, map.Height \ 2)
+        Assert.Equal(width * 0.6 * 1.4, WorldAt(demo, map.Width, 0).X - WorldAt(demo, 0, 0).X, 6)
+        ClickTool(demo.ToolBar1, "FE")
+        Assert.Equal(start.X, WorldAt(demo, 0, 0).X, 6)
+        demo.Close()
+    End Sub
+
+    ''' <summary>Moves the mouse to a pixel and reads the decimal degrees the status bar shows.</summary>
+    Private Function WorldAt(ByVal Map As PictureBox, ByVal Status As StatusBar, ByVal X As Integer, ByVal Y As Integer) As PointR
+        MouseMoveAt(Map, X, Y)
+        Dim parts() As String = Status.Panels(1).Text.Split({"X: ", "  Y: "}, StringSplitOptions.RemoveEmptyEntries)
+        Return New PointR(CDbl(parts(0)), CDbl(parts(1)))
+    End Function
+
+    Private Function WorldAt(ByVal Demo As ValueRenderersApp, ByVal X As Integer, ByVal Y As Integer) As PointR
+        Return WorldAt(Demo.PictureBox1, Demo.StatusBar1, X, Y)
+    End Function
+
+    ''' <summary>The pixel under a world point, worked out from what the status bar reads at two pixels.</summary>
+    Private Function PixelOf(ByVal Map As PictureBox, ByVal Status As StatusBar, ByVal World As PointR) As Point
+        Dim origin As PointR = WorldAt(Map, Status, 0, 0)
+        Dim perPixel As Double = (WorldAt(Map, Status, 1000, 0).X - origin.X) / 1000
+        Return New Point(CInt((World.X - origin.X) / perPixel), CInt((origin.Y - World.Y) / perPixel))
+    End Function
+
+End Class
