@@ -18,11 +18,11 @@ Partial Public Class LayerDescriptionApp
     'It can be modified using the Windows Form Designer.  
     'Do not modify it using the code editor.
     Friend WithEvents PictureBox1 As System.Windows.Forms.PictureBox
-    Friend WithEvents txtDescription As System.Windows.Forms.TextBox
+    Friend WithEvents lblDescription As System.Windows.Forms.Label
     <System.Diagnostics.DebuggerStepThrough()> Private Sub InitializeComponent()
         Dim resources As System.Resources.ResourceManager = New System.Resources.ResourceManager(GetType(LayerDescriptionApp))
         Me.PictureBox1 = New System.Windows.Forms.PictureBox()
-        Me.txtDescription = New System.Windows.Forms.TextBox()
+        Me.lblDescription = New System.Windows.Forms.Label()
         Me.SuspendLayout()
         '
         'PictureBox1
@@ -33,21 +33,18 @@ Partial Public Class LayerDescriptionApp
         Me.PictureBox1.TabIndex = 0
         Me.PictureBox1.TabStop = False
         '
-        'txtDescription
+        'lblDescription
         '
-        Me.txtDescription.Location = New System.Drawing.Point(616, 8)
-        Me.txtDescription.Multiline = True
-        Me.txtDescription.Name = "txtDescription"
-        Me.txtDescription.ReadOnly = True
-        Me.txtDescription.ScrollBars = System.Windows.Forms.ScrollBars.Vertical
-        Me.txtDescription.Size = New System.Drawing.Size(304, 504)
-        Me.txtDescription.TabIndex = 1
+        Me.lblDescription.Location = New System.Drawing.Point(616, 8)
+        Me.lblDescription.Name = "lblDescription"
+        Me.lblDescription.Size = New System.Drawing.Size(304, 504)
+        Me.lblDescription.TabIndex = 1
         '
         'LayerDescriptionApp
         '
         Me.AutoScaleBaseSize = New System.Drawing.Size(5, 13)
         Me.ClientSize = New System.Drawing.Size(928, 520)
-        Me.Controls.Add(Me.txtDescription)
+        Me.Controls.Add(Me.lblDescription)
         Me.Controls.Add(Me.PictureBox1)
         Me.Icon = CType(resources.GetObject("$this.Icon"), System.Drawing.Icon)
         Me.Name = "LayerDescriptionApp"

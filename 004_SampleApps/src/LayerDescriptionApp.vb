@@ -40,7 +40,7 @@ Public Class LayerDescriptionApp
         description.AppendLine("    Top: " & layer.Extent.Top)
         description.AppendLine("    Right: " & layer.Extent.Right)
         description.AppendLine("    Bottom: " & layer.Extent.Bottom)
-        txtDescription.Text = description.ToString()
+        lblDescription.Text = description.ToString()
     End Sub
 
 End Class

@@ -42,7 +42,7 @@ Public Class JobTests
     <Fact>
     Public Sub LayerDescriptionDescribesTheCountiesBesideTheirMap()
         Dim demo As LayerDescriptionApp = Open(Of LayerDescriptionApp)()
-        Dim text As String = demo.txtDescription.Text
+        Dim text As String = demo.lblDescription.Text
         For Each line As String In {"Name: texascounties", "Records: 34", "    name", "    pop2001", "    AVG_SALE97", "Left: -106", "Right: -94", "Bottom: 26.75"}
             Assert.Contains(line, text)
         Next
