@@ -104,7 +104,7 @@ Public Class StreetMapApp
                 xIcons.Add(New MapSuite.SymbolValueRenderer.Value("mil", New MapSuite.AreaSymbol(New Pen(Color.Black), New Drawing2D.HatchBrush(Drawing2D.HatchStyle.Vertical, Color.Black, Color.CadetBlue))))
                 xIcons.Add(New MapSuite.SymbolValueRenderer.Value("edu", New MapSuite.AreaSymbol(New Pen(Color.Black), New SolidBrush(Color.LightSeaGreen))))
                 xIcons.Add(New MapSuite.SymbolValueRenderer.Value("pri", New MapSuite.AreaSymbol(New Pen(Color.Black), New SolidBrush(Color.LightPink))))
-                xIcons.Add(New MapSuite.SymbolValueRenderer.Value("park", New MapSuite.AreaSymbol(New Pen(Color.Black), New TextureBrush(New Bitmap("..\sampledata\Textures\richgreenwood.bmp")))))
+                xIcons.Add(New MapSuite.SymbolValueRenderer.Value("park", New MapSuite.AreaSymbol(New Pen(Color.Black), New TextureBrush(New Bitmap("../sampledata/Textures/richgreenwood.bmp")))))
                 xIcons.Add(New MapSuite.SymbolValueRenderer.Value("airport", New MapSuite.AreaSymbol(New Pen(Color.Brown), New SolidBrush(Color.FromArgb(222, 215, 202)))))
 
                 'Parks
@@ -113,7 +113,7 @@ Public Class StreetMapApp
                 'LabelValueCollection (airport has additional logic with a icon)
                 Dim xLabels As New MapSuite.LabelValueCollection
                 Dim xAirPort As New MapSuite.TextSymbol()
-                xAirPort.PointSymbol = New MapSuite.PointSymbol(New Bitmap("..\sampledata\icons\090.bmp"))
+                xAirPort.PointSymbol = New MapSuite.PointSymbol(New Bitmap("../sampledata/icons/090.bmp"))
                 xLabels.Add(New MapSuite.LabelValueRenderer.LabelValue("airport", xAirPort))
                 Dim xPolyLab As New MapSuite.LabelValueRenderer("Type", "Type", xLabels)
 
@@ -230,25 +230,25 @@ Public Class StreetMapApp
                 Dim xLabSym4 As New MapSuite.TextSymbol(New Font("Arial", 12, FontStyle.Regular), New SolidBrush(Color.Transparent))
                 Dim xLabSym5 As New MapSuite.TextSymbol(New Font("Arial", 12, FontStyle.Regular), New SolidBrush(Color.Transparent))
 
-                xLabSym.PointSymbol = New MapSuite.PointSymbol(New Bitmap("..\sampledata\icons\35IH.gif"))
+                xLabSym.PointSymbol = New MapSuite.PointSymbol(New Bitmap("../sampledata/icons/35IH.gif"))
                 ' Keys must equal the Name field exactly as written, double spaces included, or
                 ' that road gets no shield.
                 xLabels.Add(New MapSuite.LabelValueRenderer.LabelValue("I-35", xLabSym))
 
-                xLabSym2.PointSymbol = New MapSuite.PointSymbol(New Bitmap("..\sampledata\icons\1Road.gif"))
+                xLabSym2.PointSymbol = New MapSuite.PointSymbol(New Bitmap("../sampledata/icons/1Road.gif"))
                 xLabels.Add(New MapSuite.LabelValueRenderer.LabelValue("Mo-Pac  Expy", xLabSym2))
 
-                xLabSym3.PointSymbol = New MapSuite.PointSymbol(New Bitmap("..\sampledata\icons\183Road.gif"))
+                xLabSym3.PointSymbol = New MapSuite.PointSymbol(New Bitmap("../sampledata/icons/183Road.gif"))
                 ' One shield symbol serves these four road names.
                 xLabels.Add(New MapSuite.LabelValueRenderer.LabelValue("Anderson  Ln", xLabSym3))
                 xLabels.Add(New MapSuite.LabelValueRenderer.LabelValue("United States Highway 183", xLabSym3))
                 xLabels.Add(New MapSuite.LabelValueRenderer.LabelValue("Ed Bluestein  Blvd", xLabSym3))
                 xLabels.Add(New MapSuite.LabelValueRenderer.LabelValue("Bastrop  Hwy", xLabSym3))
 
-                xLabSym4.PointSymbol = New MapSuite.PointSymbol(New Bitmap("..\sampledata\icons\290Road.gif"))
+                xLabSym4.PointSymbol = New MapSuite.PointSymbol(New Bitmap("../sampledata/icons/290Road.gif"))
                 xLabels.Add(New MapSuite.LabelValueRenderer.LabelValue("United States Highway 290", xLabSym4))
 
-                xLabSym5.PointSymbol = New MapSuite.PointSymbol(New Bitmap("..\sampledata\icons\111Road.gif"))
+                xLabSym5.PointSymbol = New MapSuite.PointSymbol(New Bitmap("../sampledata/icons/111Road.gif"))
                 xLabels.Add(New MapSuite.LabelValueRenderer.LabelValue("Airport  Blvd", xLabSym5))
 
                 Dim xLabelRenderer As New MapSuite.LabelValueRenderer("Name", "Name", xLabels)
@@ -383,13 +383,13 @@ Public Class StreetMapApp
 
                 Dim xCol As New MapSuite.SymbolValueCollection
                 Dim xS1 As New MapSuite.PointSymbol(MapSuite.PointStyleEnum.BitMap)
-                xS1.BitMap = New Bitmap("..\sampledata\textures\greendot.gif")
+                xS1.BitMap = New Bitmap("../sampledata/Textures/greendot.gif")
 
                 Dim xS2 As New MapSuite.PointSymbol(MapSuite.PointStyleEnum.BitMap)
-                xS2.BitMap = New Bitmap("..\sampledata\textures\save.gif")
+                xS2.BitMap = New Bitmap("../sampledata/Textures/save.gif")
 
                 Dim xS3 As New MapSuite.PointSymbol(MapSuite.PointStyleEnum.BitMap)
-                xS3.BitMap = New Bitmap("..\sampledata\textures\greenstar.gif")
+                xS3.BitMap = New Bitmap("../sampledata/Textures/greenstar.gif")
 
                 xCol.Add(New MapSuite.SymbolValueRenderer.Value("retail", xS1))
                 xCol.Add(New MapSuite.SymbolValueRenderer.Value("apartments", xS2))
@@ -397,6 +397,7 @@ Public Class StreetMapApp
                 Dim xSym As New MapSuite.SymbolValueRenderer("type", xCol)
                 xThresh.SymbolRenderers.Add(xSym)
                 xThresh.LabelRenderers.Add(New MapSuite.LabelRenderer("Name", New MapSuite.TextSymbol(New Font("Arial", 8, FontStyle.Bold), New SolidBrush(Color.Black), 0, 0)))
+                Layer.Thresholds.Add(xThresh)
 
                 ' The lower band reuses xSym from the upper band, so the point icons stay the same
                 ' while the labels switch to the masked pair.

@@ -75,6 +75,19 @@ Public Module FormDriver
         Return Pixels(Image).Count(Function(p) p = argb)
     End Function
 
+    ''' <summary>How many pixels of this colour lie in a box of the image (the box is clipped to it).</summary>
+    Public Function CountIn(ByVal Image As Image, ByVal Box As Rectangle, ByVal Colour As Color) As Integer
+        Dim map As Bitmap = CType(Image, Bitmap)
+        Box.Intersect(New Rectangle(0, 0, map.Width, map.Height))
+        Dim count As Integer = 0
+        For x As Integer = Box.Left To Box.Right - 1
+            For y As Integer = Box.Top To Box.Bottom - 1
+                If map.GetPixel(x, y).ToArgb() = Colour.ToArgb() Then count += 1
+            Next
+        Next
+        Return count
+    End Function
+
     ''' <summary>The centre of the pixels of this colour.</summary>
     Public Function CentreOf(ByVal Image As Image, ByVal Colour As Color) As Point
         Dim argb As Integer = Colour.ToArgb()

@@ -105,6 +105,95 @@ Public Class JobTests
         Return Enumerable.Range(0, Map.Width).Count(Function(x) CType(Map, Bitmap).GetPixel(x, row).ToArgb() <> Color.White.ToArgb())
     End Function
 
+    <Fact>
+    Public Sub LabelValueRendererNamesCapitalsFirstAndAllCitiesBelowTheBand()
+        Dim demo As LabelValueRenderersApp = Open(Of LabelValueRenderersApp)()
+        ' Labels start at the city and run right and down; the circles are at most 18 pixels wide.
+        Dim nameBeside = Function(lon As Double, lat As Double) As Integer
+                             Dim city As Point = PixelOf(demo.PictureBox1, demo.StatusBar1, New PointR(lon, lat))
+                             Return CountIn(demo.PictureBox1.Image, New Rectangle(city.X + 10, city.Y, 30, 12), Color.Black)
+                         End Function
+        Assert.True(CountOf(demo.PictureBox1.Image, Color.LightGreen) > 10000)
+        Assert.True(nameBeside(2.35, 48.85) > 0)
+        Assert.Equal(0, nameBeside(4.83, 45.76))
+
+        ClickTool(demo.ToolBar1, "ZI")
+        Dim lyon As Point = PixelOf(demo.PictureBox1, demo.StatusBar1, New PointR(4.83, 45.76))
+        MouseDownAt(demo.PictureBox1, lyon.X, lyon.Y)
+        Assert.True(nameBeside(4.83, 45.76) > 0)
+        demo.Close()
+    End Sub
+
+    <Fact>
+    Public Sub SymbolCollectionsShadowMexicoAndItsCities()
+        Dim demo As SymbolCollectionApp = Open(Of SymbolCollectionApp)()
+        Dim map As Image = demo.PictureBox1.Image
+        Assert.True(CountOf(map, Color.LightPink) > 10000)
+        Assert.True(CountOf(map, Color.LightGreen) > 20)
+        Assert.True(CountOf(map, Color.Red) > 100)
+        ' Below Mexico's eastern tip at (-87, 21.5) the black copy shows 3 pixels right of the pink one.
+        Dim tip As Point = PixelOf(demo.PictureBox1, demo.StatusBar1, New PointR(-87, 21.5))
+        Assert.True(CountIn(map, New Rectangle(tip.X - 1, tip.Y + 3, 5, 8), Color.Black) > 15)
+        demo.Close()
+    End Sub
+
+    <Fact>
+    Public Sub CustomRendererDrawsThroughTheFormsHandlers()
+        Dim demo As CustomSymbolsApp = Open(Of CustomSymbolsApp)()
+        Dim map As Image = demo.PictureBox1.Image
+        ' The gradient fill runs from pink to light green; a plain fill would leave a few colours.
+        Dim colours As Integer = Enumerable.Range(0, map.Width).SelectMany(Function(x) Enumerable.Range(0, map.Height).Where(Function(y) y Mod 7 = 0).Select(Function(y) CType(map, Bitmap).GetPixel(x, y).ToArgb())).Distinct().Count()
+        Assert.True(colours > 100, colours.ToString())
+        ' The glow of each city is yellow about its centre.
+        Dim city As Point = PixelOf(demo.PictureBox1, demo.StatusBar1, New PointR(-100.31, 25.67))
+        Dim yellow As Integer = 0
+        For x As Integer = city.X - 2 To city.X + 2
+            For y As Integer = city.Y - 2 To city.Y + 2
+                Dim c As Color = CType(map, Bitmap).GetPixel(x, y)
+                If c.R > 150 AndAlso c.R = c.G AndAlso c.B = 0 Then yellow += 1
+            Next
+        Next
+        Assert.True(yellow > 0)
+        demo.Close()
+    End Sub
+
+    <Fact>
+    Public Sub MultipleRenderersSwitchesFillsAndShowsNumbers()
+        Dim demo As MultipleRenderers = Open(Of MultipleRenderers)()
+        ' The south-west tract: 10 percent owners (first class), 90 percent renters (above the cap).
+        Dim tract As Point = PixelOf(demo.PictureBox1, demo.StatusBar1, New PointR(-97.8275, 30.18))
+        Assert.Equal(Color.LightGoldenrodYellow.ToArgb(), CType(demo.PictureBox1.Image, Bitmap).GetPixel(tract.X, tract.Y).ToArgb())
+        demo.RadioBtnRenter.Checked = True
+        Assert.Equal(Color.DarkGreen.ToArgb(), CType(demo.PictureBox1.Image, Bitmap).GetPixel(tract.X, tract.Y).ToArgb())
+        Assert.Equal(0, CountOf(demo.PictureBox1.Image, Color.Navy))
+        demo.CheckBoxNumbers.Checked = True
+        Assert.True(CountOf(demo.PictureBox1.Image, Color.Navy) > 100)
+        demo.CheckBoxNumbers.Checked = False
+        Assert.Equal(0, CountOf(demo.PictureBox1.Image, Color.Navy))
+        demo.Close()
+    End Sub
+
+    <Fact>
+    Public Sub StreetMapShowsItsLayersAndTheStreetLevelBand()
+        Dim demo As StreetMapApp = Open(Of StreetMapApp)()
+        Dim map As Image = demo.PictureBox1.Image
+        ' Water, parks, rails, point bitmaps (save.gif) and the I-35 shield.
+        For Each colour As Color In {Color.LightBlue, Color.LightSeaGreen, Color.DarkGray, Color.RoyalBlue, Color.Red, Color.DarkOrange}
+            Assert.True(CountOf(map, colour) > 0, colour.Name)
+        Next
+        Assert.Equal(0, CountOf(map, Color.WhiteSmoke))
+
+        ClickTool(demo.ToolBar1, "ZI")
+        For click As Integer = 1 To 6
+            Dim street As Point = PixelOf(demo.PictureBox1, demo.StatusBar1, New PointR(-97.745, 30.286))
+            MouseDownAt(demo.PictureBox1, street.X, street.Y)
+        Next
+        ' 19th St (A41) is cased black and white-smoke at street level.
+        Assert.True(CountOf(demo.PictureBox1.Image, Color.WhiteSmoke) > 100)
+        Assert.Equal(0, CountOf(demo.PictureBox1.Image, Color.DarkOrange))
+        demo.Close()
+    End Sub
+
     ''' <summary>The toolbar and status bar every map demo shares, read through one of them.</summary>
     <Fact>
     Public Sub ToolbarMovesTheMapAndTheStatusBarReadsTheMouse()
