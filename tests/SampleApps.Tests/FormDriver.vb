@@ -2,6 +2,9 @@ Imports System.Drawing.Imaging
 Imports System.Reflection
 Imports System.Runtime.InteropServices
 
+' The forms share one message loop and one working folder, so the tests run one at a time.
+<Assembly: CollectionBehavior(DisableTestParallelization:=True)>
+
 ''' <summary>
 ''' Opens the program's forms as the menu does and works their toolbar, map and links the way a
 ''' user's clicks reach them: through the controls' own event methods.
