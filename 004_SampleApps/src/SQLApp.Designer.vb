@@ -78,7 +78,7 @@ Partial Public Class SQLApp
 		Me.DataGrid1.Name = "DataGrid1"
 		Me.DataGrid1.ReadOnly = True
 		Me.DataGrid1.Size = New System.Drawing.Size(912, 264)
-		Me.DataGrid1.TabIndex = 21
+		Me.DataGrid1.TabIndex = 27
 		'
 		'StatusBar1
 		'

@@ -114,12 +114,13 @@ Namespace MapSuite
             Return SQLQuery(SQL, False, IdName).Rows.Cast(Of DataRow)().Select(Function(r) CInt(r(IdName))).ToArray()
         End Function
 
+        ''' <summary>Makes these records the selection, drawn with SelectSymbols.</summary>
         Public Sub Selects(ByVal Ids() As Integer)
-            mSelected.AddRange(Ids)
+            mSelected = New List(Of Integer)(Ids)
         End Sub
 
         Public Sub Selects(ByVal Id As Object)
-            mSelected.Add(CInt(Id))
+            Selects(New Integer() {CInt(Id)})
         End Sub
 
         Public Sub Deselects()

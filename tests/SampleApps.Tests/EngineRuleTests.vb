@@ -128,7 +128,8 @@ Public Class EngineRuleTests
         Assert.Equal("RecID", table.Columns(table.Columns.Count - 2).ColumnName)
         Dim first As DataRow = table.Rows(0)
         Assert.Same(counties.GetShape(CInt(first("RecID"))), first(table.Columns.Count - 1))
-        Assert.Equal(1, counties.SQLQuery("Select * from texascounties where name ='King'", False, "RecID").Rows.Count)
+        ' The other form returns the ids alone: King is the fifth record.
+        Assert.Equal({5}, counties.SQLQuery("Select * from texascounties where name ='King'", "RecID"))
 
         Dim failure As Exception = Record.Exception(Sub() counties.SQLQuery("Select * from texascounties where acres > 5", False, "RecID"))
         Assert.Contains("acres", failure.Message)

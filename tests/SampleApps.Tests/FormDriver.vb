@@ -45,22 +45,27 @@ Public Module FormDriver
         Raise(Map, "OnMouseMove", New MouseEventArgs(MouseButtons.None, 0, X, Y, 0))
     End Sub
 
-    ''' <summary>Clicks a link and returns the form it opened, closing that form again.</summary>
-    Public Function FormOpenedBy(ByVal Link As LinkLabel) As Form
+    ''' <summary>Runs an action that opens a modal form and returns that form, closing it again.</summary>
+    Public Function FormOpenedWhile(ByVal Owner As Form, ByVal Action As Action) As Form
         Dim opened As Form = Nothing
         Dim timer As New Timer With {.Interval = 100}
         AddHandler timer.Tick, Sub()
                                    For Each f As Form In Application.OpenForms.Cast(Of Form)().ToArray()
-                                       If f IsNot Link.FindForm() Then
+                                       If f IsNot Owner Then
                                            opened = f
                                            f.Close()
                                        End If
                                    Next
                                End Sub
         timer.Start()
-        Raise(Link, "OnLinkClicked", New LinkLabelLinkClickedEventArgs(Link.Links(0)))
+        Action()
         timer.Stop()
         Return opened
+    End Function
+
+    ''' <summary>Clicks a link and returns the form it opened, closing that form again.</summary>
+    Public Function FormOpenedBy(ByVal Link As LinkLabel) As Form
+        Return FormOpenedWhile(Link.FindForm(), Sub() Raise(Link, "OnLinkClicked", New LinkLabelLinkClickedEventArgs(Link.Links(0))))
     End Function
 
     Private Function Pixels(ByVal Image As Image) As Integer()

@@ -194,6 +194,64 @@ Public Class JobTests
         demo.Close()
     End Sub
 
+    <Fact>
+    Public Sub LayerInformationSelectsAndZoomsToThePickedCounty()
+        Dim demo As LayerInfoApp = Open(Of LayerInfoApp)()
+        Dim table As DataTable = CType(demo.DataGrid1.DataSource, DataTable)
+        Dim names As List(Of String) = table.Rows.Cast(Of DataRow)().Select(Function(r) CStr(r("name"))).ToList()
+        Assert.Equal(34, names.Count)
+        Assert.Equal(names.OrderBy(Function(n) n, StringComparer.Ordinal), names)
+
+        For Each county As String In {"King", "Travis"}
+            Dim row As Integer = names.IndexOf(county)
+            demo.DataGrid1.CurrentCell = New DataGridCell(row, 0)
+            ' The view is centred on the county, which its gradient fills (pink to light green).
+            Dim centre As PointShape = CType(table.Rows(row)("Shape"), BaseAreaShape).Envelope.Center
+            Dim shown As PointR = WorldAt(demo.PictureBox1, demo.StatusBar1, demo.PictureBox1.Width \ 2, demo.PictureBox1.Height \ 2)
+            Assert.Equal(centre.X, shown.X, 1)
+            Assert.Equal(centre.Y, shown.Y, 1)
+            Dim fill As Color = CType(demo.PictureBox1.Image, Bitmap).GetPixel(demo.PictureBox1.Width \ 2, demo.PictureBox1.Height \ 2)
+            Assert.InRange(CInt(fill.R), 144, 255)
+            Assert.NotEqual(Color.LightYellow.ToArgb(), fill.ToArgb())
+            Assert.True(fill.G > fill.B)
+        Next
+        demo.Close()
+    End Sub
+
+    <Fact>
+    Public Sub ShapesFromTableDrawsEachPickedCountyAndKeepsThem()
+        Dim demo As ShapesFromTable = Open(Of ShapesFromTable)()
+        demo.DataGrid1.CurrentCell = New DataGridCell(3, 0)
+        Dim one As Integer = CountOf(demo.PictureBox1.Image, Color.Bisque)
+        Assert.True(one > 100)
+        demo.DataGrid1.CurrentCell = New DataGridCell(20, 0)
+        Assert.InRange(CountOf(demo.PictureBox1.Image, Color.Bisque), one * 2 - 50, one * 2 + 50)
+        demo.Close()
+    End Sub
+
+    <Fact>
+    Public Sub SQLQueryRunsTheCannedQueriesAndReportsABadOne()
+        Dim demo As SQLApp = Open(Of SQLApp)()
+        Dim pink As New List(Of Integer)
+        For Each expected As Integer In {34, 6, 4, 1}
+            demo.cmbQuery.SelectedIndex = pink.Count
+            demo.cmdExecute.PerformClick()
+            Assert.Equal(expected, CType(demo.DataGrid1.DataSource, DataTable).Rows.Count)
+            pink.Add(CountOf(demo.PictureBox1.Image, Color.LightPink))
+        Next
+        ' The counties are cells of one size, so the pink grows with the number selected.
+        Assert.InRange(pink(3) * 34, pink(0) - 2000, pink(0) + 2000)
+        Assert.InRange(pink(1), pink(3) * 5, pink(3) * 7)
+        Assert.Equal("Select * from texascounties where name ='King'", demo.txtSQL.Text)
+
+        demo.txtSQL.Text = "Select * from texascounties where acres > 5"
+        Assert.NotNull(FormOpenedWhile(demo, Sub() demo.cmdExecute.PerformClick()))
+        demo.cmbQuery.SelectedIndex = 1
+        demo.cmdExecute.PerformClick()
+        Assert.Equal(6, CType(demo.DataGrid1.DataSource, DataTable).Rows.Count)
+        demo.Close()
+    End Sub
+
     ''' <summary>The toolbar and status bar every map demo shares, read through one of them.</summary>
     <Fact>
     Public Sub ToolbarMovesTheMapAndTheStatusBarReadsTheMouse()
