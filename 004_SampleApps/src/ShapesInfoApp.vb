@@ -101,10 +101,10 @@ Public Class ShapesInfoApp
             ' The combo's SelectedIndex is passed as the target unit, so the designer item order
             ' must line up with the library's unit numbering. FormatNumber keeps 2 decimals and
             ' uses the regional defaults for the rest, e.g. 1234.567 shows as "1,234.57".
-            lblArea1.Text = FormatNumber(CType(mShapes(ComboBoxShapes.SelectedIndex + 1), MapSuite.Geometry.BaseAreaShape).Area(MapSuite.Geometry.MapLengthUnits.Meters, ComboBoxAreaUnits.SelectedIndex), 2, -2, -2, -2)
-            lblPerimeter1.Text = FormatNumber(CType(mShapes(ComboBoxShapes.SelectedIndex + 1), MapSuite.Geometry.BaseAreaShape).Perimeter(MapSuite.Geometry.MapLengthUnits.Meters, ComboBoxLengthUnits.SelectedIndex), 2, -2, -2, -2)
+            lblArea1.Text = FormatNumber(CType(mShapes(ComboBoxShapes.SelectedIndex + 1), MapSuite.Geometry.BaseAreaShape).Area(MapSuite.Geometry.MapLengthUnits.DecimalDegrees, ComboBoxAreaUnits.SelectedIndex), 2, -2, -2, -2)
+            lblPerimeter1.Text = FormatNumber(CType(mShapes(ComboBoxShapes.SelectedIndex + 1), MapSuite.Geometry.BaseAreaShape).Perimeter(MapSuite.Geometry.MapLengthUnits.DecimalDegrees, ComboBoxLengthUnits.SelectedIndex), 2, -2, -2, -2)
             lblLength1.Text = ""
-            shapeCentroid = CType(mShapes(ComboBoxShapes.SelectedIndex + 1), MapSuite.Geometry.BaseAreaShape).Centroid(MapSuite.Geometry.MapLengthUnits.Meters)
+            shapeCentroid = CType(mShapes(ComboBoxShapes.SelectedIndex + 1), MapSuite.Geometry.BaseAreaShape).Centroid(MapSuite.Geometry.MapLengthUnits.DecimalDegrees)
             Dim currentAreaShape As BaseAreaShape = CType(mShapes(ComboBoxShapes.SelectedIndex + 1), BaseAreaShape)
             ' The upper-left corner holds min X and max Y, and the lower-right corner holds max X
             ' and min Y.
@@ -115,7 +115,7 @@ Public Class ShapesInfoApp
         ElseIf TypeOf mShapes(ComboBoxShapes.SelectedIndex + 1) Is MapSuite.Geometry.BaseLineShape Then
             lblArea1.Text = "0"
             lblPerimeter1.Text = "0"
-            lblLength1.Text = FormatNumber(CType(mShapes(ComboBoxShapes.SelectedIndex + 1), MapSuite.Geometry.BaseLineShape).Length(MapSuite.Geometry.MapLengthUnits.Meters, ComboBoxLengthUnits.SelectedIndex), 2, -2, -2, -2)
+            lblLength1.Text = FormatNumber(CType(mShapes(ComboBoxShapes.SelectedIndex + 1), MapSuite.Geometry.BaseLineShape).Length(MapSuite.Geometry.MapLengthUnits.DecimalDegrees, ComboBoxLengthUnits.SelectedIndex), 2, -2, -2, -2)
             ' Line shapes report the envelope centre as their centroid.
             shapeCentroid = CType(mShapes(ComboBoxShapes.SelectedIndex + 1), MapSuite.Geometry.BaseLineShape).Envelope.Center
             Dim currentLineShape As BaseLineShape = CType(mShapes(ComboBoxShapes.SelectedIndex + 1), BaseLineShape)

@@ -105,11 +105,11 @@ Namespace MapSuite.Geometry
         End Function
 
         Public Shared Function DecimalDegreesToDMS(ByVal Value As Double) As String
-            Dim rest As Double = Math.Abs(Value)
-            Dim degrees As Integer = CInt(Math.Floor(rest))
-            rest = (rest - degrees) * 60
-            Dim minutes As Integer = CInt(Math.Floor(rest))
-            Dim seconds As Double = (rest - minutes) * 60
+            ' Rounded to the hundredth of a second first, so that 59.999 seconds carry over.
+            Dim totalSeconds As Double = Math.Round(Math.Abs(Value) * 3600, 2)
+            Dim degrees As Integer = CInt(Math.Floor(totalSeconds / 3600))
+            Dim minutes As Integer = CInt(Math.Floor((totalSeconds - degrees * 3600) / 60))
+            Dim seconds As Double = totalSeconds - degrees * 3600 - minutes * 60
             Return IIf(Value < 0, "-", "") & degrees & "°" & minutes.ToString("00") & "'" & seconds.ToString("00.00") & """"
         End Function
     End Class
@@ -137,15 +137,72 @@ Namespace MapSuite.Geometry
             Return r
         End Function
 
+        ''' <summary>Reads this shape from a file of the replacement's own plain XML form.</summary>
         Public Function FromXMLFile(ByVal FileName As String) As BaseShape
-            Throw New NotImplementedException()
+            ReadXml(XElement.Load(FileName.Replace("\"c, IO.Path.DirectorySeparatorChar)))
+            Return Me
+        End Function
+
+        Protected MustOverride Sub ReadXml(ByVal Element As XElement)
+
+        Protected Shared Function PointsIn(ByVal Element As XElement) As PointR()
+            Return Element.Elements("Point").Select(Function(p) New PointR(CDbl(p.Attribute("X")), CDbl(p.Attribute("Y")))).ToArray()
+        End Function
+
+        ' Metres in one unit of the lengths of ShapesInfoApp's list: inches, feet, yards,
+        ' centimetres, miles, metres, kilometres; and in one unit of its areas: square inches,
+        ' square cm, square feet, square metres, square yards, ares, acres, hectares, square miles,
+        ' square km, square US survey feet, US townships.
+        Private Shared ReadOnly MetresPerLengthUnit() As Double = {0.0254, 0.3048, 0.9144, 0.01, 1609.344, 1, 1000}
+        Private Shared ReadOnly SquareMetresPerAreaUnit() As Double = {0.00064516, 0.0001, 0.09290304, 1, 0.83612736, 100, 4046.8564224, 10000, 2589988.110336, 1000000, 0.09290341161327, 93239944.93}
+
+        Protected Shared Function InLengthUnit(ByVal Metres As Double, ByVal LengthUnitIndex As Integer) As Double
+            Return Metres / MetresPerLengthUnit(LengthUnitIndex)
+        End Function
+
+        Protected Shared Function InAreaUnit(ByVal SquareMetres As Double, ByVal AreaUnitIndex As Integer) As Double
+            Return SquareMetres / SquareMetresPerAreaUnit(AreaUnitIndex)
+        End Function
+
+        ''' <summary>
+        ''' The parts in metres on the ground. Decimal degrees are taken as 111,320 m a degree of
+        ''' latitude, and of longitude times the cosine of the shape's middle latitude.
+        ''' </summary>
+        Protected Function InMetres(ByVal Parts As List(Of PointR()), ByVal CoordinateUnit As MapLengthUnits) As List(Of PointR())
+            Dim xMetres As Double
+            Dim yMetres As Double
+            Select Case CoordinateUnit
+                Case MapLengthUnits.DecimalDegrees
+                    yMetres = 111320
+                    xMetres = yMetres * Math.Cos(Envelope.Center.Y * Math.PI / 180)
+                Case MapLengthUnits.Feet, MapLengthUnits.FeetInternationalSurvey
+                    yMetres = 0.3048
+                Case MapLengthUnits.Inches
+                    yMetres = 0.0254
+                Case MapLengthUnits.Kilometers
+                    yMetres = 1000
+                Case MapLengthUnits.Miles
+                    yMetres = 1609.344
+                Case Else
+                    yMetres = 1
+            End Select
+            If CoordinateUnit <> MapLengthUnits.DecimalDegrees Then xMetres = yMetres
+            Return Parts.Select(Function(part) part.Select(Function(p) New PointR(p.X * xMetres, p.Y * yMetres)).ToArray()).ToList()
+        End Function
+
+        Protected Shared Function PathLength(ByVal Part As PointR()) As Double
+            Dim total As Double = 0
+            For i As Integer = 1 To Part.Length - 1
+                total += Math.Sqrt((Part(i).X - Part(i - 1).X) ^ 2 + (Part(i).Y - Part(i - 1).Y) ^ 2)
+            Next
+            Return total
         End Function
     End Class
 
     Public MustInherit Class BaseAreaShape
         Inherits BaseShape
 
-        ''' <summary>The outer ring first, then any holes.</summary>
+        ''' <summary>The outer ring first, then any holes; each ring closed.</summary>
         Public MustOverride Function Rings() As List(Of PointR())
 
         Public Overrides Function AllPoints() As List(Of PointR)
@@ -156,16 +213,41 @@ Namespace MapSuite.Geometry
             Return points
         End Function
 
+        ''' <summary>Twice the signed area of a closed ring (shoelace).</summary>
+        Private Shared Function DoubleArea(ByVal Ring As PointR()) As Double
+            Dim sum As Double = 0
+            For i As Integer = 1 To Ring.Length - 1
+                sum += Ring(i - 1).X * Ring(i).Y - Ring(i).X * Ring(i - 1).Y
+            Next
+            Return sum
+        End Function
+
+        ''' <summary>The outer ring's area less its holes', in the unit at AreaUnitIndex.</summary>
         Public Function Area(ByVal CoordinateUnit As MapLengthUnits, ByVal AreaUnitIndex As Integer) As Double
-            Throw New NotImplementedException()
+            Dim rings As List(Of PointR()) = InMetres(Me.Rings(), CoordinateUnit)
+            Dim squareMetres As Double = Math.Abs(DoubleArea(rings(0))) / 2
+            For i As Integer = 1 To rings.Count - 1
+                squareMetres -= Math.Abs(DoubleArea(rings(i))) / 2
+            Next
+            Return InAreaUnit(squareMetres, AreaUnitIndex)
         End Function
 
         Public Function Perimeter(ByVal CoordinateUnit As MapLengthUnits, ByVal LengthUnitIndex As Integer) As Double
-            Throw New NotImplementedException()
+            Return InLengthUnit(InMetres(Rings(), CoordinateUnit).Sum(Function(ring) PathLength(ring)), LengthUnitIndex)
         End Function
 
+        ''' <summary>The centre of mass of the outer ring, in the shape's own coordinates.</summary>
         Public Function Centroid(ByVal CoordinateUnit As MapLengthUnits) As PointShape
-            Throw New NotImplementedException()
+            Dim ring As PointR() = Rings()(0)
+            Dim x As Double = 0
+            Dim y As Double = 0
+            For i As Integer = 1 To ring.Length - 1
+                Dim cross As Double = ring(i - 1).X * ring(i).Y - ring(i).X * ring(i - 1).Y
+                x += (ring(i - 1).X + ring(i).X) * cross
+                y += (ring(i - 1).Y + ring(i).Y) * cross
+            Next
+            Dim sixArea As Double = 3 * DoubleArea(ring)
+            Return New PointShape(x / sixArea, y / sixArea)
         End Function
     End Class
 
@@ -177,6 +259,10 @@ Namespace MapSuite.Geometry
         Public Overrides Function Rings() As List(Of PointR())
             Return RingList
         End Function
+
+        Protected Overrides Sub ReadXml(ByVal Element As XElement)
+            RingList.AddRange(Element.Elements("Ring").Select(Function(r) PointsIn(r)))
+        End Sub
     End Class
 
     Public Class StraightRectangle
@@ -195,6 +281,10 @@ Namespace MapSuite.Geometry
             Dim r As RectangleR = mRectangle
             Return New List(Of PointR()) From {New PointR() {New PointR(r.Left, r.Top), New PointR(r.Right, r.Top), New PointR(r.Right, r.Bottom), New PointR(r.Left, r.Bottom), New PointR(r.Left, r.Top)}}
         End Function
+
+        Protected Overrides Sub ReadXml(ByVal Element As XElement)
+            mRectangle = New RectangleR(CDbl(Element.Attribute("Left")), CDbl(Element.Attribute("Top")), CDbl(Element.Attribute("Right")), CDbl(Element.Attribute("Bottom")))
+        End Sub
 
         Public ReadOnly Property UpperLeftPoint() As PointShape
             Get
@@ -219,12 +309,25 @@ Namespace MapSuite.Geometry
         End Function
     End Class
 
+    ''' <summary>An ellipse about its centre, its width and height in the coordinates' unit.</summary>
     Public Class Ellipse
         Inherits BaseAreaShape
 
+        Private mCenter As PointR
+        Private mWidth As Double
+        Private mHeight As Double
+
+        ''' <summary>The outline as a closed ring of 360 points.</summary>
         Public Overrides Function Rings() As List(Of PointR())
-            Throw New NotImplementedException()
+            Dim ring As PointR() = Enumerable.Range(0, 361).Select(Function(i) New PointR(mCenter.X + mWidth / 2 * Math.Cos(i * Math.PI / 180), mCenter.Y + mHeight / 2 * Math.Sin(i * Math.PI / 180))).ToArray()
+            Return New List(Of PointR()) From {ring}
         End Function
+
+        Protected Overrides Sub ReadXml(ByVal Element As XElement)
+            mCenter = New PointR(CDbl(Element.Attribute("X")), CDbl(Element.Attribute("Y")))
+            mWidth = CDbl(Element.Attribute("Width"))
+            mHeight = CDbl(Element.Attribute("Height"))
+        End Sub
     End Class
 
     Public MustInherit Class BaseLineShape
@@ -241,7 +344,7 @@ Namespace MapSuite.Geometry
         End Function
 
         Public Function Length(ByVal CoordinateUnit As MapLengthUnits, ByVal LengthUnitIndex As Integer) As Double
-            Throw New NotImplementedException()
+            Return InLengthUnit(InMetres(Lines(), CoordinateUnit).Sum(Function(line) PathLength(line)), LengthUnitIndex)
         End Function
     End Class
 
@@ -253,6 +356,10 @@ Namespace MapSuite.Geometry
         Public Overrides Function Lines() As List(Of PointR())
             Return New List(Of PointR()) From {Points}
         End Function
+
+        Protected Overrides Sub ReadXml(ByVal Element As XElement)
+            Points = PointsIn(Element)
+        End Sub
     End Class
 
     Public Class MultiLine
@@ -263,6 +370,10 @@ Namespace MapSuite.Geometry
         Public Overrides Function Lines() As List(Of PointR())
             Return LineList
         End Function
+
+        Protected Overrides Sub ReadXml(ByVal Element As XElement)
+            LineList.AddRange(Element.Elements("Line").Select(Function(l) PointsIn(l)))
+        End Sub
     End Class
 
     Public MustInherit Class BasePointShape
@@ -286,6 +397,11 @@ Namespace MapSuite.Geometry
         Public Overrides Function AllPoints() As List(Of PointR)
             Return New List(Of PointR) From {New PointR(X, Y)}
         End Function
+
+        Protected Overrides Sub ReadXml(ByVal Element As XElement)
+            X = CDbl(Element.Attribute("X"))
+            Y = CDbl(Element.Attribute("Y"))
+        End Sub
     End Class
 
     Public Class MultiPoint
@@ -297,8 +413,13 @@ Namespace MapSuite.Geometry
             Return Points
         End Function
 
+        Protected Overrides Sub ReadXml(ByVal Element As XElement)
+            Points.AddRange(PointsIn(Element))
+        End Sub
+
+        ''' <summary>The mean of the points.</summary>
         Public Function Centroid() As PointShape
-            Throw New NotImplementedException()
+            Return New PointShape(Points.Average(Function(p) p.X), Points.Average(Function(p) p.Y))
         End Function
     End Class
 

@@ -252,6 +252,44 @@ Public Class JobTests
         demo.Close()
     End Sub
 
+    <Fact>
+    Public Sub InformationMeasuresEachShapeInTheChosenUnits()
+        Dim demo As ShapesInfoApp = Open(Of ShapesInfoApp)()
+        Assert.Equal(7, demo.ComboBoxShapes.Items.Count)
+        Dim areas As Integer = 0, lines As Integer = 0, points As Integer = 0
+        For shape As Integer = 0 To 6
+            demo.ComboBoxShapes.SelectedIndex = shape
+            Assert.Contains("°", demo.lblLocation1.Text)
+            If demo.lblLength1.Text = "" Then
+                areas += 1
+                ' Hectares to square km, metres to kilometres.
+                Dim hectares As Double = CDbl(demo.lblArea1.Text)
+                Dim metres As Double = CDbl(demo.lblPerimeter1.Text)
+                Assert.True(hectares > 100000 AndAlso metres > 100000)
+                demo.ComboBoxAreaUnits.SelectedIndex = 9
+                demo.ComboBoxLengthUnits.SelectedIndex = 6
+                Assert.Equal(hectares / 100, CDbl(demo.lblArea1.Text), 0)
+                Assert.Equal(metres / 1000, CDbl(demo.lblPerimeter1.Text), 0)
+                demo.ComboBoxAreaUnits.SelectedIndex = 7
+                demo.ComboBoxLengthUnits.SelectedIndex = 5
+                Assert.Contains("°", demo.lblMinX.Text)
+            ElseIf demo.lblLength1.Text <> "0" Then
+                lines += 1
+                Assert.Equal("0", demo.lblArea1.Text)
+                Assert.True(CDbl(demo.lblLength1.Text) > 100000)
+                Assert.Contains("°", demo.lblMaxY.Text)
+            Else
+                points += 1
+                Assert.Equal("0", demo.lblArea1.Text)
+            End If
+        Next
+        Assert.Equal({3, 2, 2}, {areas, lines, points})
+        For Each colour As Color In {Color.LightBlue, Color.Red, Color.YellowGreen, Color.LightYellow}
+            Assert.True(CountOf(demo.PictureBox1.Image, colour) > 50, colour.Name)
+        Next
+        demo.Close()
+    End Sub
+
     ''' <summary>The toolbar and status bar every map demo shares, read through one of them.</summary>
     <Fact>
     Public Sub ToolbarMovesTheMapAndTheStatusBarReadsTheMouse()
