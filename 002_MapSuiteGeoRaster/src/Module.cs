@@ -1,3 +1,4 @@
+using System.IO;
 using MapSuiteGeoRaster;
 
 internal partial class Module
@@ -29,6 +30,28 @@ internal partial class Module
                 break;
         }
         return geoImage;
+    }
+
+    /// <summary>
+    /// The file's type from its name, as CreateGeoImageFile's cases read it: 0 for MrSid (.sid),
+    /// 2 for ECW (.ecw), -1 for anything else, which has no reader.
+    /// </summary>
+    public static int GetFileType(string filename)
+    {
+        int nType;
+        switch (Path.GetExtension(filename).ToLowerInvariant())
+        {
+            case ".sid":
+                nType = 0;
+                break;
+            case ".ecw":
+                nType = 2;
+                break;
+            default:
+                nType = -1;
+                break;
+        }
+        return nType;
     }
 
     #endregion Public functions

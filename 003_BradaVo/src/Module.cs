@@ -8,47 +8,47 @@ using System.Security;
 /// </summary>
 internal class Module
 {
-	[MethodImpl(MethodImplOptions.Unmanaged | MethodImplOptions.PreserveSig), SuppressUnmanagedCodeSecurity]
+	[DllImport("libc"), SuppressUnmanagedCodeSecurity]
 	public unsafe static extern sbyte* strcpy(sbyte* p0, sbyte* p1);
 
 	/// <summary>
 	/// Native allocator; memory from it must be released with the matching delete below, not with
 	/// Marshal or GC calls.
 	/// </summary>
-	[MethodImpl(MethodImplOptions.Unmanaged | MethodImplOptions.PreserveSig), SuppressUnmanagedCodeSecurity]
+	[DllImport("libc", EntryPoint = "malloc"), SuppressUnmanagedCodeSecurity]
 	public unsafe static extern void* @new(uint p0);
 
-	[MethodImpl(MethodImplOptions.Unmanaged | MethodImplOptions.PreserveSig), SuppressUnmanagedCodeSecurity]
+	[DllImport("libc"), SuppressUnmanagedCodeSecurity]
 	public unsafe static extern uint strlen(sbyte* p0);
 
-	[MethodImpl(MethodImplOptions.Unmanaged | MethodImplOptions.PreserveSig), SuppressUnmanagedCodeSecurity]
+	[DllImport("libc", EntryPoint = "free"), SuppressUnmanagedCodeSecurity]
 	public unsafe static extern void @delete(void* p0);
 
 	/// <summary>
 	/// Takes a null-terminated ANSI path and the decoder object; true means the file was opened.
 	/// </summary>
-	[MethodImpl(MethodImplOptions.Unmanaged | MethodImplOptions.PreserveSig), SuppressUnmanagedCodeSecurity]
+	[DllImport("sidswrapper"), SuppressUnmanagedCodeSecurity]
 	[return: MarshalAs(UnmanagedType.U1)]
 	public unsafe static extern bool _LoadFile(sbyte* p0, ISidsWrapper* p1);
 
-	[MethodImpl(MethodImplOptions.Unmanaged | MethodImplOptions.PreserveSig), SuppressUnmanagedCodeSecurity]
+	[DllImport("sidswrapper"), SuppressUnmanagedCodeSecurity]
 	[return: MarshalAs(UnmanagedType.U1)]
 	public unsafe static extern bool _SetPassword(sbyte* p0, ISidsWrapper* p1);
 
-	[MethodImpl(MethodImplOptions.Unmanaged | MethodImplOptions.PreserveSig), SuppressUnmanagedCodeSecurity]
+	[DllImport("sidswrapper"), SuppressUnmanagedCodeSecurity]
 	public unsafe static extern int _GetWidth(ISidsWrapper* p0);
 
-	[MethodImpl(MethodImplOptions.Unmanaged | MethodImplOptions.PreserveSig), SuppressUnmanagedCodeSecurity]
+	[DllImport("sidswrapper"), SuppressUnmanagedCodeSecurity]
 	public unsafe static extern int _GetHeight(ISidsWrapper* p0);
 
-	[MethodImpl(MethodImplOptions.Unmanaged | MethodImplOptions.PreserveSig), SuppressUnmanagedCodeSecurity]
+	[DllImport("sidswrapper"), SuppressUnmanagedCodeSecurity]
 	public unsafe static extern int _GetMaxLevel(ISidsWrapper* p0);
 
-	[MethodImpl(MethodImplOptions.Unmanaged | MethodImplOptions.PreserveSig), SuppressUnmanagedCodeSecurity]
+	[DllImport("sidswrapper"), SuppressUnmanagedCodeSecurity]
 	[return: MarshalAs(UnmanagedType.U1)]
 	public unsafe static extern bool _IsFileLoaded(ISidsWrapper* p0);
 
-	[MethodImpl(MethodImplOptions.Unmanaged | MethodImplOptions.PreserveSig), SuppressUnmanagedCodeSecurity]
+	[DllImport("sidswrapper"), SuppressUnmanagedCodeSecurity]
 	[return: MarshalAs(UnmanagedType.U1)]
 	public unsafe static extern bool _HasWorldInfo(ISidsWrapper* p0);
 
@@ -56,31 +56,31 @@ internal class Module
 	/// These getters write the value through the double pointer and return whether it was
 	/// available; the pointed-to value is only meaningful when true is returned.
 	/// </summary>
-	[MethodImpl(MethodImplOptions.Unmanaged | MethodImplOptions.PreserveSig), SuppressUnmanagedCodeSecurity]
+	[DllImport("sidswrapper"), SuppressUnmanagedCodeSecurity]
 	[return: MarshalAs(UnmanagedType.U1)]
 	public unsafe static extern bool _GetXResolution(double* p0, ISidsWrapper* p1);
 
-	[MethodImpl(MethodImplOptions.Unmanaged | MethodImplOptions.PreserveSig), SuppressUnmanagedCodeSecurity]
+	[DllImport("sidswrapper"), SuppressUnmanagedCodeSecurity]
 	[return: MarshalAs(UnmanagedType.U1)]
 	public unsafe static extern bool _GetYResolution(double* p0, ISidsWrapper* p1);
 
-	[MethodImpl(MethodImplOptions.Unmanaged | MethodImplOptions.PreserveSig), SuppressUnmanagedCodeSecurity]
+	[DllImport("sidswrapper"), SuppressUnmanagedCodeSecurity]
 	[return: MarshalAs(UnmanagedType.U1)]
 	public unsafe static extern bool _GetXU(double* p0, ISidsWrapper* p1);
 
-	[MethodImpl(MethodImplOptions.Unmanaged | MethodImplOptions.PreserveSig), SuppressUnmanagedCodeSecurity]
+	[DllImport("sidswrapper"), SuppressUnmanagedCodeSecurity]
 	[return: MarshalAs(UnmanagedType.U1)]
 	public unsafe static extern bool _GetYU(double* p0, ISidsWrapper* p1);
 
-	[MethodImpl(MethodImplOptions.Unmanaged | MethodImplOptions.PreserveSig), SuppressUnmanagedCodeSecurity]
+	[DllImport("sidswrapper"), SuppressUnmanagedCodeSecurity]
 	[return: MarshalAs(UnmanagedType.U1)]
 	public unsafe static extern bool _GetXRotate(double* p0, ISidsWrapper* p1);
 
-	[MethodImpl(MethodImplOptions.Unmanaged | MethodImplOptions.PreserveSig), SuppressUnmanagedCodeSecurity]
+	[DllImport("sidswrapper"), SuppressUnmanagedCodeSecurity]
 	[return: MarshalAs(UnmanagedType.U1)]
 	public unsafe static extern bool _GetYRotate(double* p0, ISidsWrapper* p1);
 
-	[MethodImpl(MethodImplOptions.Unmanaged | MethodImplOptions.PreserveSig), SuppressUnmanagedCodeSecurity]
+	[DllImport("sidswrapper"), SuppressUnmanagedCodeSecurity]
 	[return: MarshalAs(UnmanagedType.U1)]
 	public unsafe static extern bool _IsLocked(ISidsWrapper* p0);
 
@@ -98,7 +98,7 @@ internal class Module
 	/// Arguments are the region position and size, the level, then the decoder; returns a GDI
 	/// bitmap handle that the caller owns.
 	/// </summary>
-	[MethodImpl(MethodImplOptions.Unmanaged | MethodImplOptions.PreserveSig), SuppressUnmanagedCodeSecurity]
+	[DllImport("sidswrapper"), SuppressUnmanagedCodeSecurity]
 	public unsafe static extern HBITMAP__* _GetBitmap(int p0, int p1, int p2, int p3, int p4, ISidsWrapper* p5);
 
 	[MethodImpl(MethodImplOptions.Unmanaged | MethodImplOptions.PreserveSig), SuppressUnmanagedCodeSecurity]
@@ -132,4 +132,26 @@ internal class Module
 
 	[MethodImpl(MethodImplOptions.Unmanaged | MethodImplOptions.PreserveSig), SuppressUnmanagedCodeSecurity]
 	public unsafe static extern int __CxxExceptionFilter(void* p0, void* p1, int p2, void* p3);
+}
+
+/// <summary>
+/// The native wrapper's decoder object; only its size is used here, to allocate it.
+/// </summary>
+[StructLayout(LayoutKind.Sequential, Size = 72)]
+internal struct ISidsWrapper
+{
+}
+
+/// <summary>
+/// A region read by the wrapper: Width x Height pixels of 32-bit BGRA at Bits, freed with delete.
+/// </summary>
+internal unsafe struct HBITMAP__
+{
+	public int Width;
+	public int Height;
+	public byte* Bits;
+}
+
+internal struct HINSTANCE__
+{
 }
