@@ -186,19 +186,72 @@ Namespace MapSuite
         End Function
     End Class
 
+    ''' <summary>
+    ''' A raster placed by its world file: .ecw and .sid read through GeoImage (its size, resolution
+    ''' and upper-left origin), any other image through System.Drawing and the world file beside it
+    ''' (.tfw for .tif: the extension's first and last letters and a w).
+    ''' </summary>
     Public Class ImageLayer
+        Private mGeoImage As MapSuiteGeoRaster.GeoImage
+        Private mBitmap As Bitmap
+        Private mExtent As RectangleR
+        Private mPixelWidth As Double
+        Private mPixelHeight As Double
+
         Public Sub New(ByVal FileName As String)
-            Throw New NotImplementedException()
+            Dim path As String = FileName.Replace("\"c, IO.Path.DirectorySeparatorChar)
+            Dim extension As String = IO.Path.GetExtension(path).ToLowerInvariant()
+            Dim width As Integer
+            Dim height As Integer
+            Dim left As Double
+            Dim top As Double
+            If extension = ".ecw" OrElse extension = ".sid" Then
+                mGeoImage = New MapSuiteGeoRaster.GeoImage()
+                If Not mGeoImage.LoadFile(path) Then Throw New IO.IOException("Cannot read the raster " & FileName)
+                width = mGeoImage.GetWidth()
+                height = mGeoImage.GetHeight()
+                mGeoImage.GetXResolution(mPixelWidth)
+                mGeoImage.GetYResolution(mPixelHeight)
+                mGeoImage.GetXU(left)
+                mGeoImage.GetYU(top)
+            Else
+                mBitmap = New Bitmap(path)
+                width = mBitmap.Width
+                height = mBitmap.Height
+                ' World file lines: x resolution, two rotation terms, y resolution, upper-left x and y.
+                Dim world() As Double = IO.File.ReadAllLines(IO.Path.ChangeExtension(path, extension.Substring(0, 2) & extension.Substring(extension.Length - 1) & "w")).Where(Function(line) line.Trim() <> "").Select(Function(line) Double.Parse(line, Globalization.CultureInfo.InvariantCulture)).ToArray()
+                mPixelWidth = world(0)
+                mPixelHeight = world(3)
+                left = world(4)
+                top = world(5)
+            End If
+            mPixelHeight = Math.Abs(mPixelHeight)
+            mExtent = New RectangleR(left, top, left + width * mPixelWidth, top - height * mPixelHeight)
         End Sub
 
         Friend ReadOnly Property Extent() As RectangleR
             Get
-                Throw New NotImplementedException()
+                Return mExtent
             End Get
         End Property
 
+        ''' <summary>Draws the part of the raster in view, resampled to where it lies on the map.</summary>
         Friend Sub Draw(ByVal g As Graphics, ByVal Engine As MapEngine)
-            Throw New NotImplementedException()
+            Dim view As RectangleR = Engine.VisibleWorld()
+            Dim part As New RectangleR(Math.Max(mExtent.Left, view.Left), Math.Min(mExtent.Top, view.Top), Math.Min(mExtent.Right, view.Right), Math.Max(mExtent.Bottom, view.Bottom))
+            If part.Width <= 0 OrElse part.Height <= 0 Then Return
+            ' Whole raster pixels only, so that each lands where its world position is.
+            Dim source As Rectangle = Rectangle.FromLTRB(CInt(Math.Floor((part.Left - mExtent.Left) / mPixelWidth)), CInt(Math.Floor((mExtent.Top - part.Top) / mPixelHeight)), CInt(Math.Ceiling((part.Right - mExtent.Left) / mPixelWidth)), CInt(Math.Ceiling((mExtent.Top - part.Bottom) / mPixelHeight)))
+            Dim screen As RectangleF = Engine.ScreenRectangle(New RectangleR(mExtent.Left + source.Left * mPixelWidth, mExtent.Top - source.Top * mPixelHeight, mExtent.Left + source.Right * mPixelWidth, mExtent.Top - source.Bottom * mPixelHeight))
+            If mGeoImage Is Nothing Then
+                g.DrawImage(mBitmap, screen, source, GraphicsUnit.Pixel)
+            Else
+                Dim region As Bitmap = mGeoImage.GetScaledBitmap(source.X, source.Y, source.Width, source.Height, Math.Max(1, CInt(screen.Width)), Math.Max(1, CInt(screen.Height)))
+                If region IsNot Nothing Then
+                    g.DrawImage(region, screen)
+                    region.Dispose()
+                End If
+            End If
         End Sub
     End Class
 

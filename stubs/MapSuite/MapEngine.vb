@@ -180,6 +180,20 @@ Namespace MapSuite
             Return New PointF(CSng(mWidth / 2 + (Point.X - center.X) / perPixel), CSng(mHeight / 2 - (Point.Y - center.Y) / perPixel))
         End Function
 
+        ''' <summary>Where a world rectangle lies on the image of the current view.</summary>
+        Friend Function ScreenRectangle(ByVal World As RectangleR) As RectangleF
+            Dim upperLeft As PointF = ToScreen(New PointR(World.Left, World.Top))
+            Dim lowerRight As PointF = ToScreen(New PointR(World.Right, World.Bottom))
+            Return RectangleF.FromLTRB(upperLeft.X, upperLeft.Y, lowerRight.X, lowerRight.Y)
+        End Function
+
+        ''' <summary>The world the whole image of the current view shows.</summary>
+        Friend Function VisibleWorld() As RectangleR
+            Dim upperLeft As PointR = WorldAt(mExtent, 0, 0, mWidth, mHeight)
+            Dim lowerRight As PointR = WorldAt(mExtent, mWidth, mHeight, mWidth, mHeight)
+            Return New RectangleR(upperLeft.X, upperLeft.Y, lowerRight.X, lowerRight.Y)
+        End Function
+
         Private Function ToScreen(ByVal Parts As List(Of PointR())) As List(Of PointF())
             Return Parts.Select(Function(part) part.Select(Function(p) ToScreen(p)).ToArray()).ToList()
         End Function

@@ -14,6 +14,16 @@ Public Class JobTests
         Assert.IsType(Of BaseSampleApp)(FormOpenedBy(menu.lnkThresholds))
         Assert.IsType(Of SimpleSample)(FormOpenedBy(menu.lnkSimpleSample))
         Assert.IsType(Of ZoomingApp)(FormOpenedBy(menu.lnkZooming))
+        Assert.IsType(Of LabelValueRenderersApp)(FormOpenedBy(menu.lnkLabelValueRenderer))
+        Assert.IsType(Of SymbolCollectionApp)(FormOpenedBy(menu.lnkSymbolCollections))
+        Assert.IsType(Of CustomSymbolsApp)(FormOpenedBy(menu.lnkCustomRenderer))
+        Assert.IsType(Of MultipleRenderers)(FormOpenedBy(menu.lnkMultipleRenderers))
+        Assert.IsType(Of ShapesInfoApp)(FormOpenedBy(menu.lnkInformation))
+        Assert.IsType(Of LayerInfoApp)(FormOpenedBy(menu.lnkLayerInformation))
+        Assert.IsType(Of ShapesFromTable)(FormOpenedBy(menu.lnkShapesFromTable))
+        Assert.IsType(Of SQLApp)(FormOpenedBy(menu.lnkSQLQuery))
+        Assert.IsType(Of StreetMapApp)(FormOpenedBy(menu.lnkStreetMap))
+        Assert.IsType(Of ImageApp)(FormOpenedBy(menu.lnkImageLayer))
         menu.cmdClose.PerformClick()
         Assert.True(menu.IsDisposed)
     End Sub
@@ -286,6 +296,30 @@ Public Class JobTests
         Assert.Equal({3, 2, 2}, {areas, lines, points})
         For Each colour As Color In {Color.LightBlue, Color.Red, Color.YellowGreen, Color.LightYellow}
             Assert.True(CountOf(demo.PictureBox1.Image, colour) > 50, colour.Name)
+        Next
+        demo.Close()
+    End Sub
+
+    <Fact>
+    Public Sub ImageLayerDrawsTheRoadsOverTheImageWhereverTheMapMoves()
+        Dim demo As ImageApp = Open(Of ImageApp)()
+        ' The pond of the image lies at (-76.725, 42.83); a road runs along latitude 42.85.
+        Dim pond As New PointR(-76.725, 42.83)
+        Dim road As New PointR(-76.72, 42.85)
+        Dim colourAt = Function(world As PointR) As Integer
+                           Dim p As Point = PixelOf(demo.PictureBox1, demo.StatusBar1, world)
+                           Return CType(demo.PictureBox1.Image, Bitmap).GetPixel(p.X, p.Y).ToArgb()
+                       End Function
+        For Each tool As String In {"", "ZI", "P Left", "P Up"}
+            If tool = "ZI" Then
+                ClickTool(demo.ToolBar1, tool)
+                Dim p As Point = PixelOf(demo.PictureBox1, demo.StatusBar1, pond)
+                MouseDownAt(demo.PictureBox1, p.X, p.Y)
+            ElseIf tool <> "" Then
+                ClickTool(demo.ToolBar1, tool)
+            End If
+            Assert.Equal(Color.FromArgb(&H2A, &H5A, &H6A).ToArgb(), colourAt(pond))
+            Assert.Equal(Color.LightGoldenrodYellow.ToArgb(), colourAt(road))
         Next
         demo.Close()
     End Sub
