@@ -103,12 +103,12 @@ Partial Public Class GeoCoderApp
                 sr.Add(New SymbolValueRenderer.Value("mil", New MapSuite.AreaSymbol(New Pen(Color.Black), New System.Drawing.Drawing2D.HatchBrush(System.Drawing.Drawing2D.HatchStyle.Vertical, Color.Black, Color.CadetBlue))))
                 sr.Add(New SymbolValueRenderer.Value("edu", New MapSuite.AreaSymbol(New Pen(Color.Black), New SolidBrush(Color.LightSeaGreen))))
                 sr.Add(New SymbolValueRenderer.Value("pri", New MapSuite.AreaSymbol(New Pen(Color.Black), New SolidBrush(Color.LightPink))))
-                sr.Add(New SymbolValueRenderer.Value("park", New MapSuite.AreaSymbol(New Pen(Color.Black), New TextureBrush(New Bitmap("..\sampledata\Textures\richgreenwood.bmp")))))
+                sr.Add(New SymbolValueRenderer.Value("park", New MapSuite.AreaSymbol(New Pen(Color.Black), New TextureBrush(New Bitmap("../sampledata/Textures/richgreenwood.bmp")))))
                 sr.Add(New SymbolValueRenderer.Value("airport", New MapSuite.AreaSymbol(New Pen(Color.Brown), New SolidBrush(System.Drawing.Color.FromArgb(222, 215, 202)))))
                 Dim ssr As New SymbolValueRenderer("type", sr)
                 Dim lvc As New LabelValueCollection
                 Dim lb As New TextSymbol
-                lb.PointSymbol = New MapSuite.PointSymbol(New Bitmap("..\sampledata\icons\090.bmp"))
+                lb.PointSymbol = New MapSuite.PointSymbol(New Bitmap("../sampledata/icons/090.bmp"))
                 lvc.Add(New LabelValueRenderer.LabelValue("airport", lb))
                 ' Only features of type "airport" get a label here, and it is drawn as the airport
                 ' icon.
@@ -220,23 +220,23 @@ Partial Public Class GeoCoderApp
                 ' Shield icons are attached by exact Name value. Some values keep two spaces
                 ' before the street type, as in "Mo-Pac  Expy". An icon appears only where the
                 ' field text matches the value as written.
-                ts.PointSymbol = New MapSuite.PointSymbol(New System.Drawing.Bitmap("..\sampledata\icons\35IH.gif"))
+                ts.PointSymbol = New MapSuite.PointSymbol(New System.Drawing.Bitmap("../sampledata/icons/35IH.gif"))
                 lr.Add(New LabelValueRenderer.LabelValue("I-35", ts))
 
-                ts_1.PointSymbol = New MapSuite.PointSymbol(New System.Drawing.Bitmap("..\sampledata\icons\1Road.gif"))
+                ts_1.PointSymbol = New MapSuite.PointSymbol(New System.Drawing.Bitmap("../sampledata/icons/1Road.gif"))
                 lr.Add(New LabelValueRenderer.LabelValue("Mo-Pac  Expy", ts_1))
 
-                ts_2.PointSymbol = New MapSuite.PointSymbol(New System.Drawing.Bitmap("..\sampledata\icons\183Road.gif"))
+                ts_2.PointSymbol = New MapSuite.PointSymbol(New System.Drawing.Bitmap("../sampledata/icons/183Road.gif"))
                 ' Several road names share ts_2, so they all show the same shield image.
                 lr.Add(New LabelValueRenderer.LabelValue("Anderson  Ln", ts_2))
                 lr.Add(New LabelValueRenderer.LabelValue("United States Highway 183", ts_2))
                 lr.Add(New LabelValueRenderer.LabelValue("Ed Bluestein  Blvd", ts_2))
                 lr.Add(New LabelValueRenderer.LabelValue("Bastrop  Hwy", ts_2))
 
-                ts_3.PointSymbol = New MapSuite.PointSymbol(New System.Drawing.Bitmap("..\sampledata\icons\290Road.gif"))
+                ts_3.PointSymbol = New MapSuite.PointSymbol(New System.Drawing.Bitmap("../sampledata/icons/290Road.gif"))
                 lr.Add(New LabelValueRenderer.LabelValue("United States Highway 290", ts_3))
 
-                ts_4.PointSymbol = New MapSuite.PointSymbol(New System.Drawing.Bitmap("..\sampledata\icons\111Road.gif"))
+                ts_4.PointSymbol = New MapSuite.PointSymbol(New System.Drawing.Bitmap("../sampledata/icons/111Road.gif"))
                 lr.Add(New LabelValueRenderer.LabelValue("Airport  Blvd", ts_4))
                 ' This renderer is reused in the zoomed-in threshold, so the shields show in both
                 ' ranges.
@@ -378,11 +378,11 @@ Partial Public Class GeoCoderApp
 
                 Dim mSvc As New SymbolValueCollection
                 Dim pts As New PointSymbol(PointStyleEnum.ImageStyle)
-                pts.BitMap = New System.Drawing.Bitmap("..\sampledata\textures\greendot.gif")
+                pts.BitMap = New System.Drawing.Bitmap("../sampledata/Textures/greendot.gif")
                 Dim pts1 As New PointSymbol(PointStyleEnum.ImageStyle)
-                pts1.BitMap = New System.Drawing.Bitmap("..\sampledata\textures\save.gif")
+                pts1.BitMap = New System.Drawing.Bitmap("../sampledata/Textures/save.gif")
                 Dim pts2 As New PointSymbol(PointStyleEnum.ImageStyle)
-                pts2.BitMap = New System.Drawing.Bitmap("..\sampledata\textures\greenstar.gif")
+                pts2.BitMap = New System.Drawing.Bitmap("../sampledata/Textures/greenstar.gif")
                 ' Only "retail" and "apartments" point types get an image.
                 mSvc.Add(New SymbolValueRenderer.Value("retail", pts))
                 mSvc.Add(New SymbolValueRenderer.Value("apartments", pts1))

@@ -1,5 +1,6 @@
 ' Stand-in for the map engine's geocoding part (namespace MapSuite.Geocoding) that GeoCoderApp of
-' 004_SampleApps calls: the address definition and its fields, which Layer.GeoCoderQuery reads.
+' 004_SampleApps calls: the address definition and its fields, matched by Layer.GeoCoderQuery
+' against the records of the layer's own attribute table.
 Imports MapSuite.Geometry
 
 Namespace MapSuite.Geocoding
@@ -12,16 +13,93 @@ Namespace MapSuite.Geocoding
         Friend OffsetDistanceUnit As MapLengthUnits
         Friend OffsetMapUnit As MapLengthUnits
 
+        ''' <summary>
+        ''' How far the exact point lies beside its street. The coordinates are decimal degrees whatever
+        ''' MapUnit says; the distance is read in DistanceUnit.
+        ''' </summary>
         Public Sub SetOffset(ByVal Distance As Double, ByVal MapUnit As MapLengthUnits, ByVal DistanceUnit As MapLengthUnits)
             OffsetDistance = Distance
             OffsetMapUnit = MapUnit
             OffsetDistanceUnit = DistanceUnit
+        End Sub
+
+        ''' <summary>
+        ''' The records whose matching fields weigh at least RequiredMatchWeight, best first, at most
+        ''' MaxResults: their fields, then MatchWeight, RecordNumber, BaseShape and ExactPoint (empty
+        ''' when no house number matched).
+        ''' </summary>
+        Friend Function Query(ByVal Records As DataTable, ByVal Shapes As List(Of BaseShape), ByVal Address As String) As DataTable
+            Dim input As New AddressWords(Address, AddressFields.OfType(Of FormalAddressField)())
+            Dim result As DataTable = Records.Clone()
+            result.Columns.Add("MatchWeight", GetType(Integer))
+            result.Columns.Add("RecordNumber", GetType(Integer))
+            result.Columns.Add("BaseShape", GetType(Object))
+            result.Columns.Add("ExactPoint", GetType(Object))
+            Dim scores = Enumerable.Range(0, Records.Rows.Count).Select(Function(i) New With {.Index = i, .Weight = AddressFields.Where(Function(f) f.Matches(Records.Rows(i), input)).Sum(Function(f) f.MatchWeight)})
+            For Each found In scores.Where(Function(c) c.Weight >= RequiredMatchWeight).OrderByDescending(Function(c) c.Weight).Take(MaxResults)
+                Dim values As New List(Of Object)(Records.Rows(found.Index).ItemArray)
+                values.Add(found.Weight)
+                values.Add(found.Index + 1)
+                values.Add(Shapes(found.Index))
+                Dim exact As PointShape = Nothing
+                For Each numbers As LeftRightFromToHouseNumberAddressField In AddressFields.OfType(Of LeftRightFromToHouseNumberAddressField)()
+                    If exact Is Nothing Then exact = numbers.ExactPoint(Records.Rows(found.Index), input, CType(Shapes(found.Index), BaseLineShape), OffsetMetres())
+                Next
+                values.Add(If(exact, CObj(DBNull.Value)))
+                result.Rows.Add(values.ToArray())
+            Next
+            Return result
+        End Function
+
+        Private Function OffsetMetres() As Double
+            Select Case OffsetDistanceUnit
+                Case MapLengthUnits.Kilometers
+                    Return OffsetDistance * 1000
+                Case MapLengthUnits.Feet, MapLengthUnits.FeetInternationalSurvey
+                    Return OffsetDistance * 0.3048
+                Case MapLengthUnits.Inches
+                    Return OffsetDistance * 0.0254
+                Case MapLengthUnits.Miles
+                    Return OffsetDistance * 1609.344
+                Case MapLengthUnits.DecimalDegrees
+                    Return OffsetDistance * 111320
+                Case Else
+                    Return OffsetDistance
+            End Select
+        End Function
+    End Class
+
+    ''' <summary>
+    ''' An address split into its house number (the first all-digit word, -1 without one) and its
+    ''' words in capitals; the street name is made of the words that no formal field knows.
+    ''' </summary>
+    Friend Class AddressWords
+        Friend HouseNumber As Integer = -1
+        Friend Words As New List(Of String)
+        Friend StreetName As String
+
+        Friend Sub New(ByVal Address As String, ByVal FormalFields As IEnumerable(Of FormalAddressField))
+            For Each word As String In Address.ToUpperInvariant().Split(New Char() {" "c, ","c}, StringSplitOptions.RemoveEmptyEntries)
+                If HouseNumber < 0 AndAlso Words.Count = 0 AndAlso word.All(Function(c) Char.IsDigit(c)) Then
+                    HouseNumber = CInt(word)
+                Else
+                    Words.Add(word)
+                End If
+            Next
+            StreetName = String.Join(" ", Words.Where(Function(w) Not FormalFields.Any(Function(f) f.FormalItems.Any(Function(i) i.Input.ToUpperInvariant() = w))))
         End Sub
     End Class
 
     Public MustInherit Class AddressField
         Public Name As String
         Public MatchWeight As Integer
+
+        ''' <summary>Whether this field of the record matches the address.</summary>
+        Friend MustOverride Function Matches(ByVal Record As DataRow, ByVal Address As AddressWords) As Boolean
+
+        Protected Shared Function Text(ByVal Record As DataRow, ByVal FieldName As String) As String
+            Return Record(FieldName).ToString().Trim().ToUpperInvariant()
+        End Function
     End Class
 
     Public Class LeftRightFromToHouseNumberAddressField
@@ -31,6 +109,63 @@ Namespace MapSuite.Geocoding
         Public ToLeftFieldName As String
         Public FromRightFieldName As String
         Public ToRightFieldName As String
+
+        ''' <summary>
+        ''' The from and to numbers of the side whose range holds the house number, its numbers odd or
+        ''' even as the side's from number is; Nothing when neither side holds it.
+        ''' </summary>
+        Private Function SideOf(ByVal Record As DataRow, ByVal HouseNumber As Integer, ByRef IsLeft As Boolean) As Double()
+            Dim fields(,) As String = {{FromLeftFieldName, ToLeftFieldName}, {FromRightFieldName, ToRightFieldName}}
+            For side As Integer = 0 To 1
+                Dim from As Integer = CInt(Record(fields(side, 0)))
+                Dim [to] As Integer = CInt(Record(fields(side, 1)))
+                If HouseNumber >= Math.Min(from, [to]) AndAlso HouseNumber <= Math.Max(from, [to]) AndAlso (HouseNumber - from) Mod 2 = 0 Then
+                    IsLeft = (side = 0)
+                    Return New Double() {from, [to]}
+                End If
+            Next
+            Return Nothing
+        End Function
+
+        Friend Overrides Function Matches(ByVal Record As DataRow, ByVal Address As AddressWords) As Boolean
+            Return SideOf(Record, Address.HouseNumber, False) IsNot Nothing
+        End Function
+
+        ''' <summary>
+        ''' The point along the street as far from its first vertex as the house number lies from the
+        ''' side's from number towards its to number, moved OffsetMetres to that side (left or right
+        ''' of the street's direction). Nothing when no range holds the number.
+        ''' </summary>
+        Friend Function ExactPoint(ByVal Record As DataRow, ByVal Address As AddressWords, ByVal Street As BaseLineShape, ByVal OffsetMetres As Double) As PointShape
+            Dim isLeft As Boolean
+            Dim range() As Double = SideOf(Record, Address.HouseNumber, isLeft)
+            If range Is Nothing Then Return Nothing
+            Dim share As Double = If(range(1) = range(0), 0.5, (Address.HouseNumber - range(0)) / (range(1) - range(0)))
+            Dim points As List(Of PointR) = Street.AllPoints()
+            Dim total As Double = 0
+            For i As Integer = 1 To points.Count - 1
+                total += Distance(points(i - 1), points(i))
+            Next
+            Dim left As Double = share * total
+            For i As Integer = 1 To points.Count - 1
+                Dim segment As Double = Distance(points(i - 1), points(i))
+                If left <= segment OrElse i = points.Count - 1 Then
+                    Dim dx As Double = (points(i).X - points(i - 1).X) / segment
+                    Dim dy As Double = (points(i).Y - points(i - 1).Y) / segment
+                    Dim side As Double = If(isLeft, 1, -1)
+                    Dim metresPerDegree As Double = 111320
+                    Dim x As Double = points(i - 1).X + dx * left - side * dy * OffsetMetres / (metresPerDegree * Math.Cos(points(i).Y * Math.PI / 180))
+                    Dim y As Double = points(i - 1).Y + dy * left + side * dx * OffsetMetres / metresPerDegree
+                    Return New PointShape(x, y)
+                End If
+                left -= segment
+            Next
+            Return Nothing
+        End Function
+
+        Private Shared Function Distance(ByVal A As PointR, ByVal B As PointR) As Double
+            Return Math.Sqrt((B.X - A.X) ^ 2 + (B.Y - A.Y) ^ 2)
+        End Function
     End Class
 
     Public Class FormalItem
@@ -48,6 +183,12 @@ Namespace MapSuite.Geocoding
 
         Public FieldName As String
         Public FormalItems As New List(Of FormalItem)
+
+        ''' <summary>Some word of the address, in its stored form, is the record's value.</summary>
+        Friend Overrides Function Matches(ByVal Record As DataRow, ByVal Address As AddressWords) As Boolean
+            Dim value As String = Text(Record, FieldName)
+            Return value <> "" AndAlso FormalItems.Any(Function(i) i.Formal.ToUpperInvariant() = value AndAlso Address.Words.Contains(i.Input.ToUpperInvariant()))
+        End Function
     End Class
 
     Public Class StreeNameAddressField
@@ -61,6 +202,32 @@ Namespace MapSuite.Geocoding
         Public FieldName As String
         Public MatchPercentage As Integer
         Public SpecialMatchType As SpecialMatchTypes
+
+        ''' <summary>
+        ''' The address's street name is at least MatchPercentage alike to the record's (100 less the
+        ''' share of letters to change); with StartsWith, to as much of the record's name as it is long.
+        ''' </summary>
+        Friend Overrides Function Matches(ByVal Record As DataRow, ByVal Address As AddressWords) As Boolean
+            Dim wanted As String = Address.StreetName
+            Dim stored As String = Text(Record, FieldName)
+            If wanted = "" OrElse stored = "" Then Return False
+            If SpecialMatchType = SpecialMatchTypes.StartsWith AndAlso stored.Length > wanted.Length Then stored = stored.Substring(0, wanted.Length)
+            Return 100 * (1 - Changes(wanted, stored) / Math.Max(wanted.Length, stored.Length)) >= MatchPercentage
+        End Function
+
+        ''' <summary>The fewest letters to insert, delete or replace to turn one word into the other.</summary>
+        Private Shared Function Changes(ByVal A As String, ByVal B As String) As Integer
+            Dim previous() As Integer = Enumerable.Range(0, B.Length + 1).ToArray()
+            For i As Integer = 1 To A.Length
+                Dim current(B.Length) As Integer
+                current(0) = i
+                For j As Integer = 1 To B.Length
+                    current(j) = Math.Min(Math.Min(previous(j) + 1, current(j - 1) + 1), previous(j - 1) + If(A(i - 1) = B(j - 1), 0, 1))
+                Next
+                previous = current
+            Next
+            Return previous(B.Length)
+        End Function
     End Class
 
 End Namespace

@@ -135,8 +135,12 @@ Namespace MapSuite
             Return mShapes(Id - 1)
         End Function
 
+        ''' <summary>
+        ''' Geocodes the address against this layer's own attribute table, which holds the fields of
+        ''' the database the connection string names (that Jet database can't be opened here).
+        ''' </summary>
         Public Function GeoCoderQuery(ByVal Address As String, ByVal Definition As Geocoding.AddressDefinition, ByVal IndexName As String, ByVal ConnectionString As String) As DataTable
-            Throw New NotImplementedException()
+            Return Definition.Query(mTable, mShapes, Address)
         End Function
     End Class
 

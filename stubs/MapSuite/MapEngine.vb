@@ -41,6 +41,8 @@ Namespace MapSuite
         Public Sub GetMap(ByVal g As Graphics, ByVal Extent As RectangleR, ByVal Width As Integer, ByVal Height As Integer, ByVal Unit As MapLengthUnits, ByVal Rotation As Single)
             SetView(Extent, Width, Height)
             g.Clear(CanvasColor)
+            ' An empty extent, as before a form sets its first view, shows the canvas alone.
+            If DegreesPerPixel(Extent, Width, Height) <= 0 Then Return
             For Each image As ImageLayer In ImageLayers
                 image.Draw(g, Me)
             Next
@@ -206,7 +208,7 @@ Namespace MapSuite
         End Function
 
         Public Function ToWorldCoordinate(ByVal X As Integer, ByVal Y As Integer, ByVal Width As Integer, ByVal Height As Integer) As PointR
-            If mExtent.Width = 0 Then Return New PointR
+            If DegreesPerPixel(mExtent, Width, Height) <= 0 Then Return New PointR
             Return WorldAt(mExtent, X, Y, Width, Height)
         End Function
 

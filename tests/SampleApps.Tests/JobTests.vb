@@ -24,6 +24,7 @@ Public Class JobTests
         Assert.IsType(Of SQLApp)(FormOpenedBy(menu.lnkSQLQuery))
         Assert.IsType(Of StreetMapApp)(FormOpenedBy(menu.lnkStreetMap))
         Assert.IsType(Of ImageApp)(FormOpenedBy(menu.lnkImageLayer))
+        Assert.IsType(Of GeoCoderApp)(FormOpenedBy(menu.lnkGeoCoder))
         menu.cmdClose.PerformClick()
         Assert.True(menu.IsDisposed)
     End Sub
@@ -321,6 +322,26 @@ Public Class JobTests
             Assert.Equal(Color.FromArgb(&H2A, &H5A, &H6A).ToArgb(), colourAt(pond))
             Assert.Equal(Color.LightGoldenrodYellow.ToArgb(), colourAt(road))
         Next
+        demo.Close()
+    End Sub
+
+    <Fact>
+    Public Sub GeoCoderFindsAddressesAndShowsThePickedOne()
+        Dim demo As GeoCoderApp = Open(Of GeoCoderApp)()
+        Dim streets As New Dictionary(Of String, String) From {{"1234 Mary Street West", "Mary"}, {"1234 Alameda", "Alameda"}, {"1 Lockhert", "Lockhart"}, {"1500 heter str", "Heterick"}, {"2000 N Lamar Boulevard", "Lamar"}}
+        For Each address As String In streets.Keys
+            demo.cmbAddress.Text = address
+            demo.cmdFind.PerformClick()
+            Dim found As DataTable = CType(demo.DataGrid1.DataSource, DataTable)
+            Assert.Equal(streets(address), found.Rows(0)("fename"))
+            ' Picking the best candidate zooms to it: the street in red, the address in orange.
+            demo.DataGrid1.CurrentCell = New DataGridCell(0, If(demo.DataGrid1.CurrentCell.ColumnNumber = 1, 2, 1))
+            Assert.True(CountOf(demo.PictureBox1.Image, Color.Red) > 50, address)
+            Assert.True(CountOf(demo.PictureBox1.Image, Color.Orange) > 20, address)
+        Next
+        demo.cmbAddress.Text = "99 Nowhere Road"
+        demo.cmdFind.PerformClick()
+        Assert.Equal(0, CType(demo.DataGrid1.DataSource, DataTable).Rows.Count)
         demo.Close()
     End Sub
 
