@@ -141,30 +141,12 @@ Namespace MapSuite.Geocoding
             Dim range() As Double = SideOf(Record, Address.HouseNumber, isLeft)
             If range Is Nothing Then Return Nothing
             Dim share As Double = If(range(1) = range(0), 0.5, (Address.HouseNumber - range(0)) / (range(1) - range(0)))
-            Dim points As List(Of PointR) = Street.AllPoints()
-            Dim total As Double = 0
-            For i As Integer = 1 To points.Count - 1
-                total += Distance(points(i - 1), points(i))
-            Next
-            Dim left As Double = share * total
-            For i As Integer = 1 To points.Count - 1
-                Dim segment As Double = Distance(points(i - 1), points(i))
-                If left <= segment OrElse i = points.Count - 1 Then
-                    Dim dx As Double = (points(i).X - points(i - 1).X) / segment
-                    Dim dy As Double = (points(i).Y - points(i - 1).Y) / segment
-                    Dim side As Double = If(isLeft, 1, -1)
-                    Dim metresPerDegree As Double = 111320
-                    Dim x As Double = points(i - 1).X + dx * left - side * dy * OffsetMetres / (metresPerDegree * Math.Cos(points(i).Y * Math.PI / 180))
-                    Dim y As Double = points(i - 1).Y + dy * left + side * dx * OffsetMetres / metresPerDegree
-                    Return New PointShape(x, y)
-                End If
-                left -= segment
-            Next
-            Return Nothing
-        End Function
-
-        Private Shared Function Distance(ByVal A As PointR, ByVal B As PointR) As Double
-            Return Math.Sqrt((B.X - A.X) ^ 2 + (B.Y - A.Y) ^ 2)
+            Dim direction As PointR
+            Dim onStreet As PointR = Street.PointAlong(share, direction)
+            ' The left of the direction (dx, dy) is (-dy, dx); degrees of longitude shrink by the latitude's cosine.
+            Dim side As Double = If(isLeft, 1, -1)
+            Dim metresPerDegree As Double = 111320
+            Return New PointShape(onStreet.X - side * direction.Y * OffsetMetres / (metresPerDegree * Math.Cos(onStreet.Y * Math.PI / 180)), onStreet.Y + side * direction.X * OffsetMetres / metresPerDegree)
         End Function
     End Class
 

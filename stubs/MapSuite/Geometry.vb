@@ -116,8 +116,13 @@ Namespace MapSuite.Geometry
 
     Public MustInherit Class BaseShape
 
+        ''' <summary>The shape's rings, lines or points, each part a run of vertices.</summary>
+        Friend MustOverride Function Parts() As List(Of PointR())
+
         ''' <summary>Every vertex of the shape, used for its envelope.</summary>
-        Public MustOverride Function AllPoints() As List(Of PointR)
+        Public Function AllPoints() As List(Of PointR)
+            Return Parts().SelectMany(Function(part) part).ToList()
+        End Function
 
         Public ReadOnly Property Envelope() As StraightRectangle
             Get
@@ -190,7 +195,7 @@ Namespace MapSuite.Geometry
             Return Parts.Select(Function(part) part.Select(Function(p) New PointR(p.X * xMetres, p.Y * yMetres)).ToArray()).ToList()
         End Function
 
-        Protected Shared Function PathLength(ByVal Part As PointR()) As Double
+        Friend Shared Function PathLength(ByVal Part As PointR()) As Double
             Dim total As Double = 0
             For i As Integer = 1 To Part.Length - 1
                 total += Math.Sqrt((Part(i).X - Part(i - 1).X) ^ 2 + (Part(i).Y - Part(i - 1).Y) ^ 2)
@@ -205,12 +210,8 @@ Namespace MapSuite.Geometry
         ''' <summary>The outer ring first, then any holes; each ring closed.</summary>
         Public MustOverride Function Rings() As List(Of PointR())
 
-        Public Overrides Function AllPoints() As List(Of PointR)
-            Dim points As New List(Of PointR)
-            For Each ring As PointR() In Rings()
-                points.AddRange(ring)
-            Next
-            Return points
+        Friend Overrides Function Parts() As List(Of PointR())
+            Return Rings()
         End Function
 
         ''' <summary>Twice the signed area of a closed ring (shoelace).</summary>
@@ -335,12 +336,26 @@ Namespace MapSuite.Geometry
 
         Public MustOverride Function Lines() As List(Of PointR())
 
-        Public Overrides Function AllPoints() As List(Of PointR)
-            Dim points As New List(Of PointR)
-            For Each line As PointR() In Lines()
-                points.AddRange(line)
+        Friend Overrides Function Parts() As List(Of PointR())
+            Return Lines()
+        End Function
+
+        ''' <summary>
+        ''' The point that share of the way along the lines, end to end, and the unit direction of the
+        ''' segment it lies on.
+        ''' </summary>
+        Friend Function PointAlong(ByVal Share As Double, ByRef Direction As PointR) As PointR
+            Dim points As List(Of PointR) = AllPoints()
+            Dim remaining As Double = Share * PathLength(points.ToArray())
+            For i As Integer = 1 To points.Count - 1
+                Dim segment As Double = PathLength(New PointR() {points(i - 1), points(i)})
+                If segment > 0 AndAlso (remaining <= segment OrElse i = points.Count - 1) Then
+                    Direction = New PointR((points(i).X - points(i - 1).X) / segment, (points(i).Y - points(i - 1).Y) / segment)
+                    Return New PointR(points(i - 1).X + Direction.X * remaining, points(i - 1).Y + Direction.Y * remaining)
+                End If
+                remaining -= segment
             Next
-            Return points
+            Return points(0)
         End Function
 
         Public Function Length(ByVal CoordinateUnit As MapLengthUnits, ByVal LengthUnitIndex As Integer) As Double
@@ -394,8 +409,8 @@ Namespace MapSuite.Geometry
             Me.Y = Y
         End Sub
 
-        Public Overrides Function AllPoints() As List(Of PointR)
-            Return New List(Of PointR) From {New PointR(X, Y)}
+        Friend Overrides Function Parts() As List(Of PointR())
+            Return New List(Of PointR()) From {New PointR() {New PointR(X, Y)}}
         End Function
 
         Protected Overrides Sub ReadXml(ByVal Element As XElement)
@@ -409,8 +424,8 @@ Namespace MapSuite.Geometry
 
         Public ReadOnly Points As New List(Of PointR)
 
-        Public Overrides Function AllPoints() As List(Of PointR)
-            Return Points
+        Friend Overrides Function Parts() As List(Of PointR())
+            Return New List(Of PointR()) From {Points.ToArray()}
         End Function
 
         Protected Overrides Sub ReadXml(ByVal Element As XElement)

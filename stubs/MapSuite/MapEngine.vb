@@ -158,13 +158,10 @@ Namespace MapSuite
             Next
         End Sub
 
-        ''' <summary>Points: the point; lines: the middle vertex of the first line; areas: the centre.</summary>
+        ''' <summary>Points: the point; lines: halfway along; areas: the centre.</summary>
         Private Shared Function LabelPoint(ByVal Shape As BaseShape) As PointR
             If TypeOf Shape Is BasePointShape Then Return Shape.AllPoints()(0)
-            If TypeOf Shape Is BaseLineShape Then
-                Dim line As PointR() = CType(Shape, BaseLineShape).Lines()(0)
-                Return line(line.Length \ 2)
-            End If
+            If TypeOf Shape Is BaseLineShape Then Return CType(Shape, BaseLineShape).PointAlong(0.5, New PointR)
             Return Shape.Envelope.ToRectangleR().Center
         End Function
 
