@@ -9,18 +9,14 @@ Namespace MapSuite.Geocoding
         Public RequiredMatchWeight As Integer
         Public MaxResults As Integer
         Public AddressFields As New List(Of AddressField)
-        Friend OffsetDistance As Double
-        Friend OffsetDistanceUnit As MapLengthUnits
-        Friend OffsetMapUnit As MapLengthUnits
+        Private mOffsetMetres As Double
 
         ''' <summary>
         ''' How far the exact point lies beside its street. The coordinates are decimal degrees whatever
         ''' MapUnit says; the distance is read in DistanceUnit.
         ''' </summary>
         Public Sub SetOffset(ByVal Distance As Double, ByVal MapUnit As MapLengthUnits, ByVal DistanceUnit As MapLengthUnits)
-            OffsetDistance = Distance
-            OffsetMapUnit = MapUnit
-            OffsetDistanceUnit = DistanceUnit
+            mOffsetMetres = Distance * MetresIn(DistanceUnit)
         End Sub
 
         ''' <summary>
@@ -43,29 +39,12 @@ Namespace MapSuite.Geocoding
                 values.Add(Shapes(found.Index))
                 Dim exact As PointShape = Nothing
                 For Each numbers As LeftRightFromToHouseNumberAddressField In AddressFields.OfType(Of LeftRightFromToHouseNumberAddressField)()
-                    If exact Is Nothing Then exact = numbers.ExactPoint(Records.Rows(found.Index), input, CType(Shapes(found.Index), BaseLineShape), OffsetMetres())
+                    If exact Is Nothing Then exact = numbers.ExactPoint(Records.Rows(found.Index), input, CType(Shapes(found.Index), BaseLineShape), mOffsetMetres)
                 Next
                 values.Add(If(exact, CObj(DBNull.Value)))
                 result.Rows.Add(values.ToArray())
             Next
             Return result
-        End Function
-
-        Private Function OffsetMetres() As Double
-            Select Case OffsetDistanceUnit
-                Case MapLengthUnits.Kilometers
-                    Return OffsetDistance * 1000
-                Case MapLengthUnits.Feet, MapLengthUnits.FeetInternationalSurvey
-                    Return OffsetDistance * 0.3048
-                Case MapLengthUnits.Inches
-                    Return OffsetDistance * 0.0254
-                Case MapLengthUnits.Miles
-                    Return OffsetDistance * 1609.344
-                Case MapLengthUnits.DecimalDegrees
-                    Return OffsetDistance * 111320
-                Case Else
-                    Return OffsetDistance
-            End Select
         End Function
     End Class
 
@@ -145,7 +124,7 @@ Namespace MapSuite.Geocoding
             Dim onStreet As PointR = Street.PointAlong(share, direction)
             ' The left of the direction (dx, dy) is (-dy, dx); degrees of longitude shrink by the latitude's cosine.
             Dim side As Double = If(isLeft, 1, -1)
-            Dim metresPerDegree As Double = 111320
+            Dim metresPerDegree As Double = MetresIn(MapLengthUnits.DecimalDegrees)
             Return New PointShape(onStreet.X - side * direction.Y * OffsetMetres / (metresPerDegree * Math.Cos(onStreet.Y * Math.PI / 180)), onStreet.Y + side * direction.X * OffsetMetres / metresPerDegree)
         End Function
     End Class

@@ -33,6 +33,26 @@ Namespace MapSuite.Geometry
         DistanceBetweenFirstTwoVertices
     End Enum
 
+    Friend Module LengthUnits
+        ''' <summary>Metres in one unit; a decimal degree counts 111,320 m.</summary>
+        Friend Function MetresIn(ByVal Unit As MapLengthUnits) As Double
+            Select Case Unit
+                Case MapLengthUnits.DecimalDegrees
+                    Return 111320
+                Case MapLengthUnits.Feet, MapLengthUnits.FeetInternationalSurvey
+                    Return 0.3048
+                Case MapLengthUnits.Inches
+                    Return 0.0254
+                Case MapLengthUnits.Kilometers
+                    Return 1000
+                Case MapLengthUnits.Miles
+                    Return 1609.344
+                Case Else
+                    Return 1
+            End Select
+        End Function
+    End Module
+
     Public Structure PointR
         Public X As Double
         Public Y As Double
@@ -174,24 +194,9 @@ Namespace MapSuite.Geometry
         ''' latitude, and of longitude times the cosine of the shape's middle latitude.
         ''' </summary>
         Protected Function InMetres(ByVal Parts As List(Of PointR()), ByVal CoordinateUnit As MapLengthUnits) As List(Of PointR())
-            Dim xMetres As Double
-            Dim yMetres As Double
-            Select Case CoordinateUnit
-                Case MapLengthUnits.DecimalDegrees
-                    yMetres = 111320
-                    xMetres = yMetres * Math.Cos(Envelope.Center.Y * Math.PI / 180)
-                Case MapLengthUnits.Feet, MapLengthUnits.FeetInternationalSurvey
-                    yMetres = 0.3048
-                Case MapLengthUnits.Inches
-                    yMetres = 0.0254
-                Case MapLengthUnits.Kilometers
-                    yMetres = 1000
-                Case MapLengthUnits.Miles
-                    yMetres = 1609.344
-                Case Else
-                    yMetres = 1
-            End Select
-            If CoordinateUnit <> MapLengthUnits.DecimalDegrees Then xMetres = yMetres
+            Dim yMetres As Double = MetresIn(CoordinateUnit)
+            Dim xMetres As Double = yMetres
+            If CoordinateUnit = MapLengthUnits.DecimalDegrees Then xMetres = yMetres * Math.Cos(Envelope.Center.Y * Math.PI / 180)
             Return Parts.Select(Function(part) part.Select(Function(p) New PointR(p.X * xMetres, p.Y * yMetres)).ToArray()).ToList()
         End Function
 

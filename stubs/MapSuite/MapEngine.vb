@@ -17,8 +17,6 @@ Namespace MapSuite
     End Enum
 
     Public Class MapEngine
-        Private Const MetresPerDegree As Double = 111320
-
         Public Layers As New LayerCollection
         Public ImageLayers As New List(Of ImageLayer)
         Public MapShapes As New List(Of PointMapShape)
@@ -100,12 +98,12 @@ Namespace MapSuite
 
         ''' <summary>The thresholds whose band holds the current scale, read in the layer's unit.</summary>
         Friend Function ActiveThresholds(ByVal Layer As Layer) As List(Of Threshold)
-            Dim scale As Double = DegreesPerPixel(mExtent, mWidth, mHeight) * MetresPerDegree
+            Dim scale As Double = DegreesPerPixel(mExtent, mWidth, mHeight) * MetresIn(MapLengthUnits.DecimalDegrees)
             Select Case Layer.ThresholdUnit
                 Case ThresholdUnits.Miles
-                    scale = scale / 1609.344
+                    scale = scale / MetresIn(MapLengthUnits.Miles)
                 Case ThresholdUnits.FeetInternationalSurvey
-                    scale = scale / 0.3048
+                    scale = scale / MetresIn(MapLengthUnits.FeetInternationalSurvey)
             End Select
             Return Layer.Thresholds.Where(Function(t) t.Contains(scale)).ToList()
         End Function
