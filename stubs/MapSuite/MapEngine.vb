@@ -46,13 +46,12 @@ Namespace MapSuite
             Next
             Dim labelled As New List(Of KeyValuePair(Of Layer, Threshold))
             For Each layer As Layer In Layers
-                Dim active As List(Of Threshold) = ActiveThresholds(layer)
                 If layer.Thresholds.Count = 0 Then
                     For Each shape As BaseShape In layer.Shapes
                         DrawWith(g, shape, DefaultSymbol(shape))
                     Next
                 End If
-                For Each threshold As Threshold In active
+                For Each threshold As Threshold In ActiveThresholds(layer)
                     For Each renderer As SymbolRenderer In threshold.SymbolRenderers
                         For i As Integer = 0 To layer.Shapes.Count - 1
                             For Each symbol As BaseSymbol In renderer.SymbolsFor(layer.Records.Rows(i))
