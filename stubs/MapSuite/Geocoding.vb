@@ -25,7 +25,13 @@ Namespace MapSuite.Geocoding
         ''' when no house number matched).
         ''' </summary>
         Friend Function Query(ByVal Records As DataTable, ByVal Shapes As List(Of BaseShape), ByVal Address As String) As DataTable
-            Dim input As New AddressWords(Address, AddressFields.OfType(Of FormalAddressField)())
+            Dim input As New AddressWords(Address, AddressFields)
+            ' A formal field listed before the street name field reads the words before the name.
+            Dim beforeName As Boolean = True
+            For Each field As AddressField In AddressFields
+                If TypeOf field Is StreeNameAddressField Then beforeName = False
+                If TypeOf field Is FormalAddressField Then CType(field, FormalAddressField).BeforeStreetName = beforeName
+            Next
             Dim result As DataTable = Records.Clone()
             result.Columns.Add("MatchWeight", GetType(Integer))
             result.Columns.Add("RecordNumber", GetType(Integer))
@@ -50,14 +56,17 @@ Namespace MapSuite.Geocoding
 
     ''' <summary>
     ''' An address split into its house number (the first all-digit word, -1 without one) and its
-    ''' words in capitals; the street name is made of the words that no formal field knows.
+    ''' words in capitals; the street name is made of the words that no formal field knows, and
+    ''' the known words stand before or after it.
     ''' </summary>
     Friend Class AddressWords
         Friend HouseNumber As Integer = -1
         Friend Words As New List(Of String)
         Friend StreetName As String
+        Friend BeforeName As New List(Of String)
+        Friend AfterName As New List(Of String)
 
-        Friend Sub New(ByVal Address As String, ByVal FormalFields As IEnumerable(Of FormalAddressField))
+        Friend Sub New(ByVal Address As String, ByVal Fields As List(Of AddressField))
             For Each word As String In Address.ToUpperInvariant().Split(New Char() {" "c, ","c}, StringSplitOptions.RemoveEmptyEntries)
                 If HouseNumber < 0 AndAlso Words.Count = 0 AndAlso word.All(Function(c) Char.IsDigit(c)) Then
                     HouseNumber = CInt(word)
@@ -65,8 +74,29 @@ Namespace MapSuite.Geocoding
                     Words.Add(word)
                 End If
             Next
-            StreetName = String.Join(" ", Words.Where(Function(w) Not FormalFields.Any(Function(f) f.FormalItems.Any(Function(i) i.Input.ToUpperInvariant() = w))))
+            Dim name As New List(Of String)
+            For Each word As String In Words
+                If Not Known(word, Fields) Then
+                    name.Add(word)
+                ElseIf name.Count = 0 Then
+                    BeforeName.Add(word)
+                Else
+                    AfterName.Add(word)
+                End If
+            Next
+            StreetName = String.Join(" ", name)
         End Sub
+
+        Private Shared Function Known(ByVal Word As String, ByVal Fields As List(Of AddressField)) As Boolean
+            For Each field As AddressField In Fields
+                If TypeOf field Is FormalAddressField Then
+                    For Each item As FormalItem In CType(field, FormalAddressField).FormalItems
+                        If item.Input.ToUpperInvariant() = Word Then Return True
+                    Next
+                End If
+            Next
+            Return False
+        End Function
     End Class
 
     Public MustInherit Class AddressField
@@ -144,11 +174,21 @@ Namespace MapSuite.Geocoding
 
         Public FieldName As String
         Public FormalItems As New List(Of FormalItem)
+        ''' <summary>Set by the definition: this field stands before its street name field.</summary>
+        Friend BeforeStreetName As Boolean
 
-        ''' <summary>Some word of the address, in its stored form, is the record's value.</summary>
+        ''' <summary>
+        ''' Some word of the address on this field's side of the street name, in its stored form,
+        ''' is the record's value.
+        ''' </summary>
         Friend Overrides Function Matches(ByVal Record As DataRow, ByVal Address As AddressWords) As Boolean
             Dim value As String = Text(Record, FieldName)
-            Return value <> "" AndAlso FormalItems.Any(Function(i) i.Formal.ToUpperInvariant() = value AndAlso Address.Words.Contains(i.Input.ToUpperInvariant()))
+            Dim words As List(Of String) = Address.AfterName
+            If BeforeStreetName Then words = Address.BeforeName
+            For Each item As FormalItem In FormalItems
+                If value <> "" AndAlso item.Formal.ToUpperInvariant() = value AndAlso words.Contains(item.Input.ToUpperInvariant()) Then Return True
+            Next
+            Return False
         End Function
     End Class
 

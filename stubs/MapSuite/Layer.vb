@@ -222,12 +222,13 @@ Namespace MapSuite
                 mBitmap = New Bitmap(path)
                 width = mBitmap.Width
                 height = mBitmap.Height
-                ' World file lines: x resolution, two rotation terms, y resolution, upper-left x and y.
+                ' World file lines: x resolution, two rotation terms, y resolution, and the x and y
+                ' of the centre of the upper-left pixel, half a pixel in from the image's corner.
                 Dim world() As Double = IO.File.ReadAllLines(IO.Path.ChangeExtension(path, extension.Substring(0, 2) & extension.Substring(extension.Length - 1) & "w")).Where(Function(line) line.Trim() <> "").Select(Function(line) Double.Parse(line, Globalization.CultureInfo.InvariantCulture)).ToArray()
                 mPixelWidth = world(0)
                 mPixelHeight = world(3)
-                left = world(4)
-                top = world(5)
+                left = world(4) - world(0) / 2
+                top = world(5) - world(3) / 2
             End If
             mPixelHeight = Math.Abs(mPixelHeight)
             mExtent = New RectangleR(left, top, left + width * mPixelWidth, top - height * mPixelHeight)

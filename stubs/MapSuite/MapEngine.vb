@@ -127,12 +127,13 @@ Namespace MapSuite
 
         ''' <summary>
         ''' Labels every record at its label point with the text symbols its renderers pick, each
-        ''' text once a map or once a quarter of the image where the threshold's labeler says so.
+        ''' text once a map or once a quarter of the image per renderer where the threshold's labeler
+        ''' says so.
         ''' </summary>
         Private Sub DrawLabels(ByVal g As Graphics, ByVal Layer As Layer, ByVal Threshold As Threshold)
-            Dim drawn As New HashSet(Of String)
             For Each renderer As LabelRenderer In Threshold.LabelRenderers
                 If Not renderer.Active Then Continue For
+                Dim drawn As New HashSet(Of String)
                 For i As Integer = 0 To Layer.Shapes.Count - 1
                     Dim record As DataRow = Layer.Records.Rows(i)
                     Dim text As String = record(renderer.TextFieldName).ToString()

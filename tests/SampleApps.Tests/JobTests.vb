@@ -202,6 +202,11 @@ Public Class JobTests
         ' 19th St (A41) is cased black and white-smoke at street level.
         Assert.True(CountOf(demo.PictureBox1.Image, Color.WhiteSmoke) > 100)
         Assert.Equal(0, CountOf(demo.PictureBox1.Image, Color.DarkOrange))
+        ' Airport Blvd shows its masked name and, from the shield renderer, its purple shield.
+        ClickTool(demo.ToolBar1, "PAN")
+        Dim airport As Point = PixelOf(demo.PictureBox1, demo.StatusBar1, New PointR(-97.716, 30.306))
+        MouseDownAt(demo.PictureBox1, airport.X, airport.Y)
+        Assert.True(CountOf(demo.PictureBox1.Image, Color.Purple) > 50)
         demo.Close()
     End Sub
 
@@ -322,6 +327,14 @@ Public Class JobTests
             Assert.Equal(Color.FromArgb(&H2A, &H5A, &H6A).ToArgb(), colourAt(pond))
             Assert.Equal(Color.LightGoldenrodYellow.ToArgb(), colourAt(road))
         Next
+        ' Three zoom-ins on, the road runs along the middle of its grey band in the image.
+        ClickTool(demo.ToolBar1, "ZI")
+        For click As Integer = 1 To 2
+            Dim p As Point = PixelOf(demo.PictureBox1, demo.StatusBar1, road)
+            MouseDownAt(demo.PictureBox1, p.X, p.Y)
+        Next
+        Assert.Equal(Color.FromArgb(200, 200, 200).ToArgb(), colourAt(New PointR(road.X, road.Y + 0.0004)))
+        Assert.Equal(Color.FromArgb(200, 200, 200).ToArgb(), colourAt(New PointR(road.X, road.Y - 0.0004)))
         demo.Close()
     End Sub
 
@@ -339,6 +352,14 @@ Public Class JobTests
             Assert.True(CountOf(demo.PictureBox1.Image, Color.Red) > 50, address)
             Assert.True(CountOf(demo.PictureBox1.Image, Color.Orange) > 20, address)
         Next
+        ' A direction counts only on its own side of the name: Lamar's prefix is N, its suffix empty.
+        Dim weights As New List(Of Integer)
+        For Each address As String In {"2501 N Lamar Blvd", "2501 Lamar Blvd N"}
+            demo.cmbAddress.Text = address
+            demo.cmdFind.PerformClick()
+            weights.Add(CInt(CType(demo.DataGrid1.DataSource, DataTable).Rows(0)("MatchWeight")))
+        Next
+        Assert.Equal({95, 90}, weights)
         demo.cmbAddress.Text = "99 Nowhere Road"
         demo.cmdFind.PerformClick()
         Assert.Equal(0, CType(demo.DataGrid1.DataSource, DataTable).Rows.Count)
