@@ -33,8 +33,12 @@ Public Module FormDriver
     End Sub
 
     Public Sub ClickTool(ByVal Bar As ToolBar, ByVal Text As String)
-        Dim button As ToolBarButton = Bar.Buttons.Cast(Of ToolBarButton)().First(Function(b) b.Text = Text)
-        Raise(Bar, "OnButtonClick", New ToolBarButtonClickEventArgs(button))
+        For Each button As ToolBarButton In Bar.Buttons
+            If button.Text = Text Then
+                Raise(Bar, "OnButtonClick", New ToolBarButtonClickEventArgs(button))
+                Return
+            End If
+        Next
     End Sub
 
     Public Sub MouseDownAt(ByVal Map As Control, ByVal X As Integer, ByVal Y As Integer)
@@ -45,42 +49,57 @@ Public Module FormDriver
         Raise(Map, "OnMouseMove", New MouseEventArgs(MouseButtons.None, 0, X, Y, 0))
     End Sub
 
+    Private mOwner As Form
+    Private mOpened As Form
+    Private mLink As LinkLabel
+
+    ''' <summary>Closes, and keeps, any form open beside the owner.</summary>
+    Private Sub CloseOpenedForm(ByVal sender As Object, ByVal e As EventArgs)
+        Dim forms(Application.OpenForms.Count - 1) As Form
+        CType(Application.OpenForms, ICollection).CopyTo(forms, 0)
+        For Each f As Form In forms
+            If f IsNot mOwner Then
+                mOpened = f
+                f.Close()
+            End If
+        Next
+    End Sub
+
     ''' <summary>Runs an action that opens a modal form and returns that form, closing it again.</summary>
     Public Function FormOpenedWhile(ByVal Owner As Form, ByVal Action As Action) As Form
-        Dim opened As Form = Nothing
-        Dim timer As New Timer With {.Interval = 100}
-        AddHandler timer.Tick, Sub()
-                                   For Each f As Form In Application.OpenForms.Cast(Of Form)().ToArray()
-                                       If f IsNot Owner Then
-                                           opened = f
-                                           f.Close()
-                                       End If
-                                   Next
-                               End Sub
+        mOwner = Owner
+        mOpened = Nothing
+        Dim timer As New Timer
+        timer.Interval = 100
+        AddHandler timer.Tick, AddressOf CloseOpenedForm
         timer.Start()
         Action()
         timer.Stop()
-        Return opened
+        Return mOpened
     End Function
+
+    Private Sub ClickLink()
+        Raise(mLink, "OnLinkClicked", New LinkLabelLinkClickedEventArgs(mLink.Links(0)))
+    End Sub
 
     ''' <summary>Clicks a link and returns the form it opened, closing that form again.</summary>
     Public Function FormOpenedBy(ByVal Link As LinkLabel) As Form
-        Return FormOpenedWhile(Link.FindForm(), Sub() Raise(Link, "OnLinkClicked", New LinkLabelLinkClickedEventArgs(Link.Links(0))))
+        mLink = Link
+        Return FormOpenedWhile(Link.FindForm(), AddressOf ClickLink)
     End Function
 
-    Private Function Pixels(ByVal Image As Image) As Integer()
+    ''' <summary>How many pixels of the image have exactly this colour.</summary>
+    Public Function CountOf(ByVal Image As Image, ByVal Colour As Color) As Integer
         Dim map As Bitmap = CType(Image, Bitmap)
         Dim data As BitmapData = map.LockBits(New Rectangle(0, 0, map.Width, map.Height), ImageLockMode.ReadOnly, PixelFormat.Format32bppArgb)
         Dim values(map.Width * map.Height - 1) As Integer
         Marshal.Copy(data.Scan0, values, 0, values.Length)
         map.UnlockBits(data)
-        Return values
-    End Function
-
-    ''' <summary>How many pixels of the image have exactly this colour.</summary>
-    Public Function CountOf(ByVal Image As Image, ByVal Colour As Color) As Integer
-        Dim argb As Integer = Colour.ToArgb()
-        Return Pixels(Image).Count(Function(p) p = argb)
+        Dim count As Integer = 0
+        For Each value As Integer In values
+            If value = Colour.ToArgb() Then count += 1
+        Next
+        Return count
     End Function
 
     ''' <summary>How many pixels of this colour lie in a box of the image (the box is clipped to it).</summary>
@@ -94,14 +113,6 @@ Public Module FormDriver
             Next
         Next
         Return count
-    End Function
-
-    ''' <summary>The centre of the pixels of this colour.</summary>
-    Public Function CentreOf(ByVal Image As Image, ByVal Colour As Color) As Point
-        Dim argb As Integer = Colour.ToArgb()
-        Dim values() As Integer = Pixels(Image)
-        Dim hits As List(Of Integer) = Enumerable.Range(0, values.Length).Where(Function(i) values(i) = argb).ToList()
-        Return New Point(CInt(hits.Average(Function(i) i Mod Image.Width)), CInt(hits.Average(Function(i) i \ Image.Width)))
     End Function
 
 End Module

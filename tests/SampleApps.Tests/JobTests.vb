@@ -112,28 +112,28 @@ Public Class JobTests
     End Sub
 
     Private Function StateWidthInMiddleRow(ByVal Map As Image) As Integer
-        Dim row As Integer = Map.Height \ 2
-        Return Enumerable.Range(0, Map.Width).Count(Function(x) CType(Map, Bitmap).GetPixel(x, row).ToArgb() <> Color.White.ToArgb())
+        Return Map.Width - CountIn(Map, New Rectangle(0, Map.Height \ 2, Map.Width, 1), Color.White)
     End Function
 
     <Fact>
     Public Sub LabelValueRendererNamesCapitalsFirstAndAllCitiesBelowTheBand()
         Dim demo As LabelValueRenderersApp = Open(Of LabelValueRenderersApp)()
-        ' Labels start at the city and run right and down; the circles are at most 18 pixels wide.
-        Dim nameBeside = Function(lon As Double, lat As Double) As Integer
-                             Dim city As Point = PixelOf(demo.PictureBox1, demo.StatusBar1, New PointR(lon, lat))
-                             Return CountIn(demo.PictureBox1.Image, New Rectangle(city.X + 10, city.Y, 30, 12), Color.Black)
-                         End Function
         Assert.True(CountOf(demo.PictureBox1.Image, Color.LightGreen) > 10000)
-        Assert.True(nameBeside(2.35, 48.85) > 0)
-        Assert.Equal(0, nameBeside(4.83, 45.76))
+        Assert.True(NameBeside(demo, New PointR(2.35, 48.85)) > 0)
+        Assert.Equal(0, NameBeside(demo, New PointR(4.83, 45.76)))
 
         ClickTool(demo.ToolBar1, "ZI")
         Dim lyon As Point = PixelOf(demo.PictureBox1, demo.StatusBar1, New PointR(4.83, 45.76))
         MouseDownAt(demo.PictureBox1, lyon.X, lyon.Y)
-        Assert.True(nameBeside(4.83, 45.76) > 0)
+        Assert.True(NameBeside(demo, New PointR(4.83, 45.76)) > 0)
         demo.Close()
     End Sub
+
+    ''' <summary>Labels start at the city and run right and down; the circles are at most 18 pixels wide.</summary>
+    Private Function NameBeside(ByVal Demo As LabelValueRenderersApp, ByVal City As PointR) As Integer
+        Dim pixel As Point = PixelOf(Demo.PictureBox1, Demo.StatusBar1, City)
+        Return CountIn(Demo.PictureBox1.Image, New Rectangle(pixel.X + 10, pixel.Y, 30, 12), Color.Black)
+    End Function
 
     <Fact>
     Public Sub SymbolCollectionsShadowMexicoAndItsCities()
@@ -153,8 +153,13 @@ Public Class JobTests
         Dim demo As CustomSymbolsApp = Open(Of CustomSymbolsApp)()
         Dim map As Image = demo.PictureBox1.Image
         ' The gradient fill runs from pink to light green; a plain fill would leave a few colours.
-        Dim colours As Integer = Enumerable.Range(0, map.Width).SelectMany(Function(x) Enumerable.Range(0, map.Height).Where(Function(y) y Mod 7 = 0).Select(Function(y) CType(map, Bitmap).GetPixel(x, y).ToArgb())).Distinct().Count()
-        Assert.True(colours > 100, colours.ToString())
+        Dim colours As New HashSet(Of Integer)
+        For x As Integer = 0 To map.Width - 1
+            For y As Integer = 0 To map.Height - 1 Step 7
+                colours.Add(CType(map, Bitmap).GetPixel(x, y).ToArgb())
+            Next
+        Next
+        Assert.True(colours.Count > 100, colours.Count.ToString())
         ' The glow of each city is yellow about its centre.
         Dim city As Point = PixelOf(demo.PictureBox1, demo.StatusBar1, New PointR(-100.31, 25.67))
         Dim yellow As Integer = 0
@@ -193,11 +198,22 @@ Public Class JobTests
             Assert.True(CountOf(map, colour) > 0, colour.Name)
         Next
         Assert.Equal(0, CountOf(map, Color.WhiteSmoke))
+        ' Streets come in pieces. Loop 1 is named once in the lower left quarter (its first two
+        ' pieces) and again in the upper left; I-35's two pieces show one shield on the map.
+        Dim named As New List(Of Boolean)
+        For Each piece As PointR In {New PointR(-97.7711, 30.247), New PointR(-97.7687, 30.274), New PointR(-97.7639, 30.325)}
+            Dim label As Point = PixelOf(demo.PictureBox1, demo.StatusBar1, piece)
+            named.Add(CountIn(map, New Rectangle(label.X + 8, label.Y + 6, 22, 9), Color.PaleGoldenrod) < 22 * 9)
+        Next
+        Assert.Equal({True, False, True}, named)
+        Assert.InRange(CountOf(map, Color.Red), 1, 180)
 
         ClickTool(demo.ToolBar1, "ZI")
         For click As Integer = 1 To 6
             Dim street As Point = PixelOf(demo.PictureBox1, demo.StatusBar1, New PointR(-97.745, 30.286))
             MouseDownAt(demo.PictureBox1, street.X, street.Y)
+            ' At about 4 feet a pixel the map is still in the upper band: its bounds are read in feet.
+            If click = 5 Then Assert.Equal(0, CountOf(demo.PictureBox1.Image, Color.WhiteSmoke))
         Next
         ' 19th St (A41) is cased black and white-smoke at street level.
         Assert.True(CountOf(demo.PictureBox1.Image, Color.WhiteSmoke) > 100)
@@ -207,6 +223,10 @@ Public Class JobTests
         Dim airport As Point = PixelOf(demo.PictureBox1, demo.StatusBar1, New PointR(-97.716, 30.306))
         MouseDownAt(demo.PictureBox1, airport.X, airport.Y)
         Assert.True(CountOf(demo.PictureBox1.Image, Color.Purple) > 50)
+        ' The Villas' name is drawn over its mask.
+        Dim villas As Point = PixelOf(demo.PictureBox1, demo.StatusBar1, New PointR(-97.745, 30.29))
+        MouseDownAt(demo.PictureBox1, villas.X, villas.Y)
+        Assert.True(CountOf(demo.PictureBox1.Image, Color.BlanchedAlmond) > 50)
         demo.Close()
     End Sub
 
@@ -214,9 +234,14 @@ Public Class JobTests
     Public Sub LayerInformationSelectsAndZoomsToThePickedCounty()
         Dim demo As LayerInfoApp = Open(Of LayerInfoApp)()
         Dim table As DataTable = CType(demo.DataGrid1.DataSource, DataTable)
-        Dim names As List(Of String) = table.Rows.Cast(Of DataRow)().Select(Function(r) CStr(r("name"))).ToList()
+        Dim names As New List(Of String)
+        For Each row As DataRow In table.Rows
+            names.Add(CStr(row("name")))
+        Next
+        Dim sorted As New List(Of String)(names)
+        sorted.Sort(StringComparer.Ordinal)
         Assert.Equal(34, names.Count)
-        Assert.Equal(names.OrderBy(Function(n) n, StringComparer.Ordinal), names)
+        Assert.Equal(sorted, names)
 
         For Each county As String In {"King", "Travis"}
             Dim row As Integer = names.IndexOf(county)
@@ -261,7 +286,7 @@ Public Class JobTests
         Assert.Equal("Select * from texascounties where name ='King'", demo.txtSQL.Text)
 
         demo.txtSQL.Text = "Select * from texascounties where acres > 5"
-        Assert.NotNull(FormOpenedWhile(demo, Sub() demo.cmdExecute.PerformClick()))
+        Assert.NotNull(FormOpenedWhile(demo, AddressOf demo.cmdExecute.PerformClick))
         demo.cmbQuery.SelectedIndex = 1
         demo.cmdExecute.PerformClick()
         Assert.Equal(6, CType(demo.DataGrid1.DataSource, DataTable).Rows.Count)
@@ -312,10 +337,6 @@ Public Class JobTests
         ' The pond of the image lies at (-76.725, 42.83); a road runs along latitude 42.85.
         Dim pond As New PointR(-76.725, 42.83)
         Dim road As New PointR(-76.72, 42.85)
-        Dim colourAt = Function(world As PointR) As Integer
-                           Dim p As Point = PixelOf(demo.PictureBox1, demo.StatusBar1, world)
-                           Return CType(demo.PictureBox1.Image, Bitmap).GetPixel(p.X, p.Y).ToArgb()
-                       End Function
         For Each tool As String In {"", "ZI", "P Left", "P Up"}
             If tool = "ZI" Then
                 ClickTool(demo.ToolBar1, tool)
@@ -324,8 +345,8 @@ Public Class JobTests
             ElseIf tool <> "" Then
                 ClickTool(demo.ToolBar1, tool)
             End If
-            Assert.Equal(Color.FromArgb(&H2A, &H5A, &H6A).ToArgb(), colourAt(pond))
-            Assert.Equal(Color.LightGoldenrodYellow.ToArgb(), colourAt(road))
+            Assert.Equal(Color.FromArgb(&H2A, &H5A, &H6A).ToArgb(), ColourAt(demo.PictureBox1, demo.StatusBar1, pond))
+            Assert.Equal(Color.LightGoldenrodYellow.ToArgb(), ColourAt(demo.PictureBox1, demo.StatusBar1, road))
         Next
         ' Three zoom-ins on, the road runs along the middle of its grey band in the image.
         ClickTool(demo.ToolBar1, "ZI")
@@ -333,8 +354,8 @@ Public Class JobTests
             Dim p As Point = PixelOf(demo.PictureBox1, demo.StatusBar1, road)
             MouseDownAt(demo.PictureBox1, p.X, p.Y)
         Next
-        Assert.Equal(Color.FromArgb(200, 200, 200).ToArgb(), colourAt(New PointR(road.X, road.Y + 0.0004)))
-        Assert.Equal(Color.FromArgb(200, 200, 200).ToArgb(), colourAt(New PointR(road.X, road.Y - 0.0004)))
+        Assert.Equal(Color.FromArgb(200, 200, 200).ToArgb(), ColourAt(demo.PictureBox1, demo.StatusBar1, New PointR(road.X, road.Y + 0.0004)))
+        Assert.Equal(Color.FromArgb(200, 200, 200).ToArgb(), ColourAt(demo.PictureBox1, demo.StatusBar1, New PointR(road.X, road.Y - 0.0004)))
         demo.Close()
     End Sub
 
@@ -348,7 +369,7 @@ Public Class JobTests
             Dim found As DataTable = CType(demo.DataGrid1.DataSource, DataTable)
             Assert.Equal(streets(address), found.Rows(0)("fename"))
             ' Picking the best candidate zooms to it: the street in red, the address in orange.
-            demo.DataGrid1.CurrentCell = New DataGridCell(0, If(demo.DataGrid1.CurrentCell.ColumnNumber = 1, 2, 1))
+            PickFirstRow(demo.DataGrid1)
             Assert.True(CountOf(demo.PictureBox1.Image, Color.Red) > 50, address)
             Assert.True(CountOf(demo.PictureBox1.Image, Color.Orange) > 20, address)
         Next
@@ -360,10 +381,30 @@ Public Class JobTests
             weights.Add(CInt(CType(demo.DataGrid1.DataSource, DataTable).Rows(0)("MatchWeight")))
         Next
         Assert.Equal({95, 90}, weights)
+        ' The address lies 50 m beside Mary St, which runs north: even numbers on its right (east),
+        ' odd ones on its left (west).
+        Dim sides As New List(Of Integer)
+        For Each address As String In {"1234 Mary", "1235 Mary"}
+            demo.cmbAddress.Text = address
+            demo.cmdFind.PerformClick()
+            PickFirstRow(demo.DataGrid1)
+            Dim street As Point = PixelOf(demo.PictureBox1, demo.StatusBar1, New PointR(-97.73, 30.256))
+            Dim east As Integer = CountIn(demo.PictureBox1.Image, New Rectangle(street.X + 3, 0, 30, demo.PictureBox1.Height), Color.Orange)
+            Dim west As Integer = CountIn(demo.PictureBox1.Image, New Rectangle(street.X - 33, 0, 30, demo.PictureBox1.Height), Color.Orange)
+            sides.Add(Math.Sign(east - west))
+        Next
+        Assert.Equal({1, -1}, sides)
         demo.cmbAddress.Text = "99 Nowhere Road"
         demo.cmdFind.PerformClick()
         Assert.Equal(0, CType(demo.DataGrid1.DataSource, DataTable).Rows.Count)
         demo.Close()
+    End Sub
+
+    ''' <summary>Picks the grid's first row anew: moving to another of its cells makes the pick count.</summary>
+    Private Sub PickFirstRow(ByVal Grid As DataGrid)
+        Dim column As Integer = 1
+        If Grid.CurrentCell.ColumnNumber = 1 Then column = 2
+        Grid.CurrentCell = New DataGridCell(0, column)
     End Sub
 
     ''' <summary>The toolbar and status bar every map demo shares, read through one of them.</summary>
@@ -410,6 +451,11 @@ Public Class JobTests
 
     Private Function WorldAt(ByVal Demo As ValueRenderersApp, ByVal X As Integer, ByVal Y As Integer) As PointR
         Return WorldAt(Demo.PictureBox1, Demo.StatusBar1, X, Y)
+    End Function
+
+    Private Function ColourAt(ByVal Map As PictureBox, ByVal Status As StatusBar, ByVal World As PointR) As Integer
+        Dim pixel As Point = PixelOf(Map, Status, World)
+        Return CType(Map.Image, Bitmap).GetPixel(pixel.X, pixel.Y).ToArgb()
     End Function
 
     ''' <summary>The pixel under a world point, worked out from what the status bar reads at two pixels.</summary>
