@@ -34,7 +34,11 @@ internal static class Program
         if (worldFile != null)
             Console.WriteLine("World file: {0}", string.Join(" ", worldFile));
         int width = int.Parse(args[2]), height = int.Parse(args[3]);
-        image.SaveScaledBitmap(args[1], 0, 0, image.GetWidth(), image.GetHeight(), width, height);
+        if (image.SaveScaledBitmap(args[1], 0, 0, image.GetWidth(), image.GetHeight(), width, height) == null)
+        {
+            Console.WriteLine("Nothing saved: no bitmap of {0} x {1}", width, height);
+            return 1;
+        }
         Console.WriteLine("Saved {0} ({1} x {2})", args[1], width, height);
         return 0;
     }
