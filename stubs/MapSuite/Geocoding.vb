@@ -37,17 +37,35 @@ Namespace MapSuite.Geocoding
             result.Columns.Add("RecordNumber", GetType(Integer))
             result.Columns.Add("BaseShape", GetType(Object))
             result.Columns.Add("ExactPoint", GetType(Object))
-            Dim scores = Enumerable.Range(0, Records.Rows.Count).Select(Function(i) New With {.Index = i, .Weight = AddressFields.Where(Function(f) f.Matches(Records.Rows(i), input)).Sum(Function(f) f.MatchWeight)})
-            For Each found In scores.Where(Function(c) c.Weight >= RequiredMatchWeight).OrderByDescending(Function(c) c.Weight).Take(MaxResults)
-                Dim values As New List(Of Object)(Records.Rows(found.Index).ItemArray)
-                values.Add(found.Weight)
-                values.Add(found.Index + 1)
-                values.Add(Shapes(found.Index))
-                Dim exact As PointShape = Nothing
-                For Each numbers As LeftRightFromToHouseNumberAddressField In AddressFields.OfType(Of LeftRightFromToHouseNumberAddressField)()
-                    If exact Is Nothing Then exact = numbers.ExactPoint(Records.Rows(found.Index), input, CType(Shapes(found.Index), BaseLineShape), mOffsetMetres)
+            ' The indexes of the records that weigh enough, heaviest first; equal weights keep their order.
+            Dim weights(Records.Rows.Count - 1) As Integer
+            Dim found As New List(Of Integer)
+            For i As Integer = 0 To Records.Rows.Count - 1
+                For Each field As AddressField In AddressFields
+                    If field.Matches(Records.Rows(i), input) Then weights(i) += field.MatchWeight
                 Next
-                values.Add(If(exact, CObj(DBNull.Value)))
+                If weights(i) >= RequiredMatchWeight Then
+                    Dim at As Integer = found.Count
+                    Do While at > 0 AndAlso weights(found(at - 1)) < weights(i)
+                        at -= 1
+                    Loop
+                    found.Insert(at, i)
+                End If
+            Next
+            For k As Integer = 0 To Math.Min(MaxResults, found.Count) - 1
+                Dim i As Integer = found(k)
+                Dim values As New List(Of Object)(Records.Rows(i).ItemArray)
+                values.Add(weights(i))
+                values.Add(i + 1)
+                values.Add(Shapes(i))
+                Dim exact As Object = DBNull.Value
+                For Each field As AddressField In AddressFields
+                    If TypeOf field Is LeftRightFromToHouseNumberAddressField AndAlso exact Is DBNull.Value Then
+                        Dim point As PointShape = CType(field, LeftRightFromToHouseNumberAddressField).ExactPoint(Records.Rows(i), input, CType(Shapes(i), BaseLineShape), mOffsetMetres)
+                        If point IsNot Nothing Then exact = point
+                    End If
+                Next
+                values.Add(exact)
                 result.Rows.Add(values.ToArray())
             Next
             Return result
@@ -61,22 +79,17 @@ Namespace MapSuite.Geocoding
     ''' </summary>
     Friend Class AddressWords
         Friend HouseNumber As Integer = -1
-        Friend Words As New List(Of String)
         Friend StreetName As String
         Friend BeforeName As New List(Of String)
         Friend AfterName As New List(Of String)
 
         Friend Sub New(ByVal Address As String, ByVal Fields As List(Of AddressField))
-            For Each word As String In Address.ToUpperInvariant().Split(New Char() {" "c, ","c}, StringSplitOptions.RemoveEmptyEntries)
-                If HouseNumber < 0 AndAlso Words.Count = 0 AndAlso word.All(Function(c) Char.IsDigit(c)) Then
-                    HouseNumber = CInt(word)
-                Else
-                    Words.Add(word)
-                End If
-            Next
             Dim name As New List(Of String)
-            For Each word As String In Words
-                If Not Known(word, Fields) Then
+            For Each word As String In Address.ToUpperInvariant().Split(New Char() {" "c, ","c}, StringSplitOptions.RemoveEmptyEntries)
+                ' A first word of digits alone is the house number.
+                If HouseNumber < 0 AndAlso name.Count = 0 AndAlso BeforeName.Count = 0 AndAlso Not word Like "*[!0-9]*" Then
+                    HouseNumber = CInt(word)
+                ElseIf Not Known(word, Fields) Then
                     name.Add(word)
                 ElseIf name.Count = 0 Then
                     BeforeName.Add(word)
@@ -149,11 +162,13 @@ Namespace MapSuite.Geocoding
             Dim isLeft As Boolean
             Dim range() As Double = SideOf(Record, Address.HouseNumber, isLeft)
             If range Is Nothing Then Return Nothing
-            Dim share As Double = If(range(1) = range(0), 0.5, (Address.HouseNumber - range(0)) / (range(1) - range(0)))
+            Dim share As Double = 0.5
+            If range(1) <> range(0) Then share = (Address.HouseNumber - range(0)) / (range(1) - range(0))
             Dim direction As PointR
             Dim onStreet As PointR = Street.PointAlong(share, direction)
             ' The left of the direction (dx, dy) is (-dy, dx); degrees of longitude shrink by the latitude's cosine.
-            Dim side As Double = If(isLeft, 1, -1)
+            Dim side As Double = -1
+            If isLeft Then side = 1
             Dim metresPerDegree As Double = MetresIn(MapLengthUnits.DecimalDegrees)
             Return New PointShape(onStreet.X - side * direction.Y * OffsetMetres / (metresPerDegree * Math.Cos(onStreet.Y * Math.PI / 180)), onStreet.Y + side * direction.X * OffsetMetres / metresPerDegree)
         End Function
@@ -218,12 +233,17 @@ Namespace MapSuite.Geocoding
 
         ''' <summary>The fewest letters to insert, delete or replace to turn one word into the other.</summary>
         Private Shared Function Changes(ByVal A As String, ByVal B As String) As Integer
-            Dim previous() As Integer = Enumerable.Range(0, B.Length + 1).ToArray()
+            Dim previous(B.Length) As Integer
+            For j As Integer = 0 To B.Length
+                previous(j) = j
+            Next
             For i As Integer = 1 To A.Length
                 Dim current(B.Length) As Integer
                 current(0) = i
                 For j As Integer = 1 To B.Length
-                    current(j) = Math.Min(Math.Min(previous(j) + 1, current(j - 1) + 1), previous(j - 1) + If(A(i - 1) = B(j - 1), 0, 1))
+                    Dim replace As Integer = 1
+                    If A(i - 1) = B(j - 1) Then replace = 0
+                    current(j) = Math.Min(Math.Min(previous(j) + 1, current(j - 1) + 1), previous(j - 1) + replace)
                 Next
                 previous = current
             Next

@@ -130,7 +130,9 @@ Namespace MapSuite.Geometry
             Dim degrees As Integer = CInt(Math.Floor(totalSeconds / 3600))
             Dim minutes As Integer = CInt(Math.Floor((totalSeconds - degrees * 3600) / 60))
             Dim seconds As Double = totalSeconds - degrees * 3600 - minutes * 60
-            Return IIf(Value < 0, "-", "") & degrees & "°" & minutes.ToString("00") & "'" & seconds.ToString("00.00") & """"
+            Dim sign As String = ""
+            If Value < 0 Then sign = "-"
+            Return sign & degrees & "°" & minutes.ToString("00") & "'" & seconds.ToString("00.00") & """"
         End Function
     End Class
 
@@ -141,7 +143,11 @@ Namespace MapSuite.Geometry
 
         ''' <summary>Every vertex of the shape, used for its envelope.</summary>
         Public Function AllPoints() As List(Of PointR)
-            Return Parts().SelectMany(Function(part) part).ToList()
+            Dim points As New List(Of PointR)
+            For Each part As PointR() In Parts()
+                points.AddRange(part)
+            Next
+            Return points
         End Function
 
         Public ReadOnly Property Envelope() As StraightRectangle
@@ -171,7 +177,11 @@ Namespace MapSuite.Geometry
         Protected MustOverride Sub ReadXml(ByVal Element As XElement)
 
         Protected Shared Function PointsIn(ByVal Element As XElement) As PointR()
-            Return Element.Elements("Point").Select(Function(p) New PointR(CDbl(p.Attribute("X")), CDbl(p.Attribute("Y")))).ToArray()
+            Dim points As New List(Of PointR)
+            For Each p As XElement In Element.Elements("Point")
+                points.Add(New PointR(CDbl(p.Attribute("X")), CDbl(p.Attribute("Y"))))
+            Next
+            Return points.ToArray()
         End Function
 
         ' Metres in one unit of the lengths of ShapesInfoApp's list: inches, feet, yards,
@@ -197,7 +207,24 @@ Namespace MapSuite.Geometry
             Dim yMetres As Double = MetresIn(CoordinateUnit)
             Dim xMetres As Double = yMetres
             If CoordinateUnit = MapLengthUnits.DecimalDegrees Then xMetres = yMetres * Math.Cos(Envelope.Center.Y * Math.PI / 180)
-            Return Parts.Select(Function(part) part.Select(Function(p) New PointR(p.X * xMetres, p.Y * yMetres)).ToArray()).ToList()
+            Dim moved As New List(Of PointR())
+            For Each part As PointR() In Parts
+                Dim scaled(part.Length - 1) As PointR
+                For i As Integer = 0 To part.Length - 1
+                    scaled(i) = New PointR(part(i).X * xMetres, part(i).Y * yMetres)
+                Next
+                moved.Add(scaled)
+            Next
+            Return moved
+        End Function
+
+        ''' <summary>The lengths of the parts in metres, in the unit at LengthUnitIndex.</summary>
+        Protected Function LengthOf(ByVal Parts As List(Of PointR()), ByVal CoordinateUnit As MapLengthUnits, ByVal LengthUnitIndex As Integer) As Double
+            Dim total As Double = 0
+            For Each part As PointR() In InMetres(Parts, CoordinateUnit)
+                total += PathLength(part)
+            Next
+            Return InLengthUnit(total, LengthUnitIndex)
         End Function
 
         Friend Shared Function PathLength(ByVal Part As PointR()) As Double
@@ -239,7 +266,7 @@ Namespace MapSuite.Geometry
         End Function
 
         Public Function Perimeter(ByVal CoordinateUnit As MapLengthUnits, ByVal LengthUnitIndex As Integer) As Double
-            Return InLengthUnit(InMetres(Rings(), CoordinateUnit).Sum(Function(ring) PathLength(ring)), LengthUnitIndex)
+            Return LengthOf(Rings(), CoordinateUnit, LengthUnitIndex)
         End Function
 
         ''' <summary>The centre of mass of the outer ring, in the shape's own coordinates.</summary>
@@ -267,7 +294,9 @@ Namespace MapSuite.Geometry
         End Function
 
         Protected Overrides Sub ReadXml(ByVal Element As XElement)
-            RingList.AddRange(Element.Elements("Ring").Select(Function(r) PointsIn(r)))
+            For Each ring As XElement In Element.Elements("Ring")
+                RingList.Add(PointsIn(ring))
+            Next
         End Sub
     End Class
 
@@ -325,7 +354,10 @@ Namespace MapSuite.Geometry
 
         ''' <summary>The outline as a closed ring of 360 points.</summary>
         Public Overrides Function Rings() As List(Of PointR())
-            Dim ring As PointR() = Enumerable.Range(0, 361).Select(Function(i) New PointR(mCenter.X + mWidth / 2 * Math.Cos(i * Math.PI / 180), mCenter.Y + mHeight / 2 * Math.Sin(i * Math.PI / 180))).ToArray()
+            Dim ring(360) As PointR
+            For i As Integer = 0 To 360
+                ring(i) = New PointR(mCenter.X + mWidth / 2 * Math.Cos(i * Math.PI / 180), mCenter.Y + mHeight / 2 * Math.Sin(i * Math.PI / 180))
+            Next
             Return New List(Of PointR()) From {ring}
         End Function
 
@@ -364,7 +396,7 @@ Namespace MapSuite.Geometry
         End Function
 
         Public Function Length(ByVal CoordinateUnit As MapLengthUnits, ByVal LengthUnitIndex As Integer) As Double
-            Return InLengthUnit(InMetres(Lines(), CoordinateUnit).Sum(Function(line) PathLength(line)), LengthUnitIndex)
+            Return LengthOf(Lines(), CoordinateUnit, LengthUnitIndex)
         End Function
     End Class
 
@@ -392,7 +424,9 @@ Namespace MapSuite.Geometry
         End Function
 
         Protected Overrides Sub ReadXml(ByVal Element As XElement)
-            LineList.AddRange(Element.Elements("Line").Select(Function(l) PointsIn(l)))
+            For Each line As XElement In Element.Elements("Line")
+                LineList.Add(PointsIn(line))
+            Next
         End Sub
     End Class
 
@@ -439,7 +473,13 @@ Namespace MapSuite.Geometry
 
         ''' <summary>The mean of the points.</summary>
         Public Function Centroid() As PointShape
-            Return New PointShape(Points.Average(Function(p) p.X), Points.Average(Function(p) p.Y))
+            Dim x As Double = 0
+            Dim y As Double = 0
+            For Each p As PointR In Points
+                x += p.X
+                y += p.Y
+            Next
+            Return New PointShape(x / Points.Count, y / Points.Count)
         End Function
     End Class
 

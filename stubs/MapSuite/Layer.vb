@@ -40,7 +40,11 @@ Namespace MapSuite
         End Sub
 
         Private Shared Function ToPoints(ByVal Coordinates As Coordinate()) As PointR()
-            Return Coordinates.Select(Function(c) New PointR(c.X, c.Y)).ToArray()
+            Dim points(Coordinates.Length - 1) As PointR
+            For i As Integer = 0 To Coordinates.Length - 1
+                points(i) = New PointR(Coordinates(i).X, Coordinates(i).Y)
+            Next
+            Return points
         End Function
 
         Private Shared Function ToShape(ByVal Shape As NetTopologySuite.Geometries.Geometry) As BaseShape
@@ -111,7 +115,11 @@ Namespace MapSuite
 
         ''' <summary>The ids of the records that the query matches.</summary>
         Public Function SQLQuery(ByVal SQL As String, ByVal IdName As String) As Integer()
-            Return SQLQuery(SQL, False, IdName).Rows.Cast(Of DataRow)().Select(Function(r) CInt(r(IdName))).ToArray()
+            Dim ids As New List(Of Integer)
+            For Each row As DataRow In SQLQuery(SQL, False, IdName).Rows
+                ids.Add(CInt(row(IdName)))
+            Next
+            Return ids.ToArray()
         End Function
 
         ''' <summary>Makes these records the selection, drawn with SelectSymbols.</summary>
@@ -224,7 +232,10 @@ Namespace MapSuite
                 height = mBitmap.Height
                 ' World file lines: x resolution, two rotation terms, y resolution, and the x and y
                 ' of the centre of the upper-left pixel, half a pixel in from the image's corner.
-                Dim world() As Double = IO.File.ReadAllLines(IO.Path.ChangeExtension(path, extension.Substring(0, 2) & extension.Substring(extension.Length - 1) & "w")).Where(Function(line) line.Trim() <> "").Select(Function(line) Double.Parse(line, Globalization.CultureInfo.InvariantCulture)).ToArray()
+                Dim world As New List(Of Double)
+                For Each line As String In IO.File.ReadAllLines(IO.Path.ChangeExtension(path, extension.Substring(0, 2) & extension.Substring(extension.Length - 1) & "w"))
+                    If line.Trim() <> "" Then world.Add(Double.Parse(line, Globalization.CultureInfo.InvariantCulture))
+                Next
                 mPixelWidth = world(0)
                 mPixelHeight = world(3)
                 left = world(4) - world(0) / 2

@@ -104,7 +104,11 @@ Namespace MapSuite
                 Case ThresholdUnits.FeetInternationalSurvey
                     scale = scale / MetresIn(MapLengthUnits.FeetInternationalSurvey)
             End Select
-            Return Layer.Thresholds.Where(Function(t) t.Contains(scale)).ToList()
+            Dim active As New List(Of Threshold)
+            For Each threshold As Threshold In Layer.Thresholds
+                If threshold.Contains(scale) Then active.Add(threshold)
+            Next
+            Return active
         End Function
 
         Private Shared Function DefaultSymbol(ByVal Shape As BaseShape) As BaseSymbol
@@ -192,7 +196,15 @@ Namespace MapSuite
         End Function
 
         Private Function ToScreen(ByVal Parts As List(Of PointR())) As List(Of PointF())
-            Return Parts.Select(Function(part) part.Select(Function(p) ToScreen(p)).ToArray()).ToList()
+            Dim screen As New List(Of PointF())
+            For Each part As PointR() In Parts
+                Dim points(part.Length - 1) As PointF
+                For i As Integer = 0 To part.Length - 1
+                    points(i) = ToScreen(part(i))
+                Next
+                screen.Add(points)
+            Next
+            Return screen
         End Function
 
         ''' <summary>The world point under a pixel of an image of the given size showing Extent.</summary>
@@ -213,9 +225,17 @@ Namespace MapSuite
 
         ''' <summary>All layers and image layers, widened to the Width:Height shape.</summary>
         Public Function GetFullExtent(ByVal Width As Integer, ByVal Height As Integer) As RectangleR
-            Dim extents As List(Of RectangleR) = Layers.Select(Function(l) l.Extent).Concat(ImageLayers.Select(Function(i) i.Extent)).ToList()
-            If extents.Count = 0 Then Return New RectangleR
-            Dim full As New RectangleR(extents.Min(Function(e) e.Left), extents.Max(Function(e) e.Top), extents.Max(Function(e) e.Right), extents.Min(Function(e) e.Bottom))
+            Dim corners As New List(Of PointR)
+            For Each layer As Layer In Layers
+                corners.Add(New PointR(layer.Extent.Left, layer.Extent.Top))
+                corners.Add(New PointR(layer.Extent.Right, layer.Extent.Bottom))
+            Next
+            For Each image As ImageLayer In ImageLayers
+                corners.Add(New PointR(image.Extent.Left, image.Extent.Top))
+                corners.Add(New PointR(image.Extent.Right, image.Extent.Bottom))
+            Next
+            If corners.Count = 0 Then Return New RectangleR
+            Dim full As RectangleR = BaseShape.BoundsOf(corners)
             Dim perPixel As Double = DegreesPerPixel(full, Width, Height)
             Dim center As PointR = full.Center
             Return New RectangleR(center.X - perPixel * Width / 2, center.Y + perPixel * Height / 2, center.X + perPixel * Width / 2, center.Y - perPixel * Height / 2)

@@ -95,18 +95,24 @@ Namespace MapSuite
             mBreaks = Breaks
         End Sub
 
+        ''' <summary>
+        ''' The symbol of the lowest break at or above the value; above every break, the above
+        ''' symbol of the highest when that is a cap. Of equal breaks the first added is lower.
+        ''' </summary>
         Friend Overrides Function SymbolsFor(ByVal Record As DataRow) As SymbolCollection
             Dim picked As New SymbolCollection
             Dim value As Double = CDbl(Record(mFieldName))
-            Dim ascending As List(Of ClassBreak) = mBreaks.OrderBy(Function(b) b.Value).ToList()
-            For Each b As ClassBreak In ascending
-                If value <= b.Value Then
-                    picked.Add(b.Symbol)
-                    Return picked
-                End If
+            Dim lowestAbove As ClassBreak = Nothing
+            Dim highest As ClassBreak = Nothing
+            For Each b As ClassBreak In mBreaks
+                If value <= b.Value AndAlso (lowestAbove Is Nothing OrElse b.Value < lowestAbove.Value) Then lowestAbove = b
+                If highest Is Nothing OrElse b.Value >= highest.Value Then highest = b
             Next
-            Dim last As ClassBreak = ascending.LastOrDefault()
-            If TypeOf last Is ClassBreakCap Then picked.Add(CType(last, ClassBreakCap).AboveSymbol)
+            If lowestAbove IsNot Nothing Then
+                picked.Add(lowestAbove.Symbol)
+            ElseIf TypeOf highest Is ClassBreakCap Then
+                picked.Add(CType(highest, ClassBreakCap).AboveSymbol)
+            End If
             Return picked
         End Function
     End Class

@@ -13,7 +13,6 @@ Namespace MapSuite
 
     Public Enum PointStyleEnum
         Circle
-        Square
         Star
         Plus
         Custom
@@ -134,9 +133,6 @@ Namespace MapSuite
                 Case PointStyleEnum.Circle, PointStyleEnum.CustomStyle
                     g.FillEllipse(Brush, p.X - h, p.Y - h, Size, Size)
                     g.DrawEllipse(Pen, p.X - h, p.Y - h, Size, Size)
-                Case PointStyleEnum.Square
-                    g.FillRectangle(Brush, p.X - h, p.Y - h, Size, Size)
-                    g.DrawRectangle(Pen, p.X - h, p.Y - h, Size, Size)
                 Case PointStyleEnum.Plus
                     Dim w As Single = Size / 6
                     Dim plus As New GraphicsPath(FillMode.Winding)
@@ -147,7 +143,8 @@ Namespace MapSuite
                 Case PointStyleEnum.Star
                     Dim star(9) As PointF
                     For i As Integer = 0 To 9
-                        Dim radius As Double = IIf(i Mod 2 = 0, h, h * 0.4)
+                        Dim radius As Double = h * 0.4
+                        If i Mod 2 = 0 Then radius = h
                         Dim angle As Double = Math.PI / 2 + i * Math.PI / 5
                         star(i) = New PointF(CSng(p.X + radius * Math.Cos(angle)), CSng(p.Y - radius * Math.Sin(angle)))
                     Next
