@@ -218,12 +218,12 @@ Public Class JobTests
         ' 19th St (A41) is cased black and white-smoke at street level.
         Assert.True(CountOf(demo.PictureBox1.Image, Color.WhiteSmoke) > 100)
         Assert.Equal(0, CountOf(demo.PictureBox1.Image, Color.DarkOrange))
-        ' Airport Blvd shows its masked name and, from the shield renderer, its purple shield.
+        ' Airport Blvd shows its name and, from the shield renderer, its purple shield.
         ClickTool(demo.ToolBar1, "PAN")
         Dim airport As Point = PixelOf(demo.PictureBox1, demo.StatusBar1, New PointR(-97.716, 30.306))
         MouseDownAt(demo.PictureBox1, airport.X, airport.Y)
         Assert.True(CountOf(demo.PictureBox1.Image, Color.Purple) > 50)
-        ' The Villas' name is drawn over its mask.
+        ' The Villas' name has its mask behind it.
         Dim villas As Point = PixelOf(demo.PictureBox1, demo.StatusBar1, New PointR(-97.745, 30.29))
         MouseDownAt(demo.PictureBox1, villas.X, villas.Y)
         Assert.True(CountOf(demo.PictureBox1.Image, Color.BlanchedAlmond) > 50)
