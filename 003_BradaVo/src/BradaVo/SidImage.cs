@@ -83,6 +83,7 @@ namespace BradaVo
 					// Stretches to exactly destWidth x destHeight; aspect ratio is not preserved
 					// when the two ratios differ.
 					destBmap = new Bitmap(bitmap, sz);
+					bitmap.Dispose();
 					result = destBmap;
 				}
 			}
