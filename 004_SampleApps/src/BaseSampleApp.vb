@@ -115,13 +115,13 @@ Public Class BaseSampleApp
                 Dim emphasisLine11 As Pen = New Pen(Color.Black, 10)
 
                 emphasisLine11.EndCap = LineCap.Round
-                emphasisLine11.EndCap = Drawing.Drawing2D.LineCap.Round
+                emphasisLine11.StartCap = Drawing.Drawing2D.LineCap.Round
                 emphasisLine.Add(New SymbolValueRenderer.Value("A11", New LineSymbol(emphasisLine11)))
 
                 Dim emphasisLine12 As Pen = New Pen(Color.Black, 6)
 
-                emphasisLine11.EndCap = LineCap.Round
-                emphasisLine11.EndCap = Drawing.Drawing2D.LineCap.Round
+                emphasisLine12.EndCap = LineCap.Round
+                emphasisLine12.StartCap = Drawing.Drawing2D.LineCap.Round
                 emphasisLine.Add(New SymbolValueRenderer.Value("A25", New LineSymbol(emphasisLine12)))
                 ' One pen, emphasisLine12, is shared by four codes.
                 emphasisLine.Add(New SymbolValueRenderer.Value("A21", New LineSymbol(emphasisLine12)))
@@ -193,6 +193,7 @@ Public Class BaseSampleApp
         ' Only the Graphics is released here. The bitmap stays in use as the PictureBox image.
         mapGraphics.Dispose()
         'Setting the Image of Picture Box with the bitmap of Image
+        If PictureBox1.Image IsNot Nothing Then PictureBox1.Image.Dispose()
         PictureBox1.Image = mapImage
 
     End Sub

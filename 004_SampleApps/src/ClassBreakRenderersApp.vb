@@ -49,6 +49,7 @@ Public Class ClassBreakRenderersApp
         mMapEngine.GetMap(mGraphics, mCurrentExtent, mBitMap.Width, mBitMap.Height, MapLengthUnits.Inches, 0.0F)
         ' The graphics object is released here; the bitmap stays referenced by PictureBox1.
         mGraphics.Dispose()
+        If PictureBox1.Image IsNot Nothing Then PictureBox1.Image.Dispose()
         PictureBox1.Image = mBitMap
 
     End Sub

@@ -70,6 +70,7 @@ Public Class CustomSymbolsApp
 
             ' Dispose used resources
             mPathGradientBrush.Dispose()
+            mPath.Dispose()
         Next
     End Sub
 
@@ -89,6 +90,8 @@ Public Class CustomSymbolsApp
 
         g.DrawString(Text, mFont, mLinearGradientBrush, mRectangleF, mStringFormat)
         mLinearGradientBrush.Dispose()
+        mFont.Dispose()
+        mStringFormat.Dispose()
     End Sub
 
     Private Sub mCustomPointSymbol_CustomDraw(ByVal g As System.Drawing.Graphics, ByVal PointF As System.Drawing.PointF, ByVal PointSymbol As PointSymbol) Handles mCustomPointSymbol.CustomDraw
@@ -109,6 +112,7 @@ Public Class CustomSymbolsApp
         g.FillEllipse(mPathGradientBrush, mRectangle)
 
         mPathGradientBrush.Dispose()
+        mPath.Dispose()
     End Sub
 
     Private Sub PictureBox1_MouseMove(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles PictureBox1.MouseMove
@@ -127,6 +131,7 @@ Public Class CustomSymbolsApp
         Dim mGraphicsMap As Graphics = Graphics.FromImage(mMapImage)
         mMapEngine.GetMap(mGraphicsMap, mCurrentExtent, mMapImage.Width, mMapImage.Height, Geometry.MapLengthUnits.Feet, 0)
         mGraphicsMap.Dispose()
+        If Me.PictureBox1.Image IsNot Nothing Then Me.PictureBox1.Image.Dispose()
         Me.PictureBox1.Image = mMapImage
 
     End Sub

@@ -60,6 +60,7 @@ Partial Public Class GeoCoderApp
         ' The Graphics is released once drawing is done. The bitmap itself stays in use as the
         ' picture box image.
         mapGraphics.Dispose()
+        If Me.PictureBox1.Image IsNot Nothing Then Me.PictureBox1.Image.Dispose()
         Me.PictureBox1.Image = mapBitmap
     End Sub
 
@@ -164,11 +165,11 @@ Partial Public Class GeoCoderApp
                 Dim sr As New SymbolValueCollection
                 Dim pi As New Pen(System.Drawing.Color.Black, 10)
                 pi.EndCap = LineCap.Round
-                pi.EndCap = LineCap.Round
+                pi.StartCap = LineCap.Round
                 sr.Add(New SymbolValueRenderer.Value("A11", New MapSuite.LineSymbol(pi)))
                 Dim pi15 As New Pen(System.Drawing.Color.Black, 6)
-                pi.EndCap = LineCap.Round
-                pi.EndCap = LineCap.Round
+                pi15.EndCap = LineCap.Round
+                pi15.StartCap = LineCap.Round
                 sr.Add(New SymbolValueRenderer.Value("A25", New MapSuite.LineSymbol(pi15)))
                 sr.Add(New SymbolValueRenderer.Value("A21", New MapSuite.LineSymbol(pi15)))
                 sr.Add(New SymbolValueRenderer.Value("A35", New MapSuite.LineSymbol(pi15)))
@@ -282,8 +283,8 @@ Partial Public Class GeoCoderApp
                 pi0_2.StartCap = LineCap.Round
 
                 Dim pi0_3 As New Pen(System.Drawing.Color.Yellow, 3)
-                pi0_2.EndCap = LineCap.Round
-                pi0_2.StartCap = LineCap.Round
+                pi0_3.EndCap = LineCap.Round
+                pi0_3.StartCap = LineCap.Round
 
                 sr1.Add(New SymbolValueRenderer.Value("A35", New MapSuite.LineSymbol(pi0_2)))
                 sr1.Add(New SymbolValueRenderer.Value("A31", New MapSuite.LineSymbol(pi0_3)))
@@ -671,7 +672,7 @@ Partial Public Class GeoCoderApp
         stp.FormalItems.Add(New MapSuite.Geocoding.FormalItem("CRT", "CT"))
         stp.FormalItems.Add(New MapSuite.Geocoding.FormalItem("CT", "CT"))
         stp.FormalItems.Add(New MapSuite.Geocoding.FormalItem("COURTS", "CTS"))
-        stp.FormalItems.Add(New MapSuite.Geocoding.FormalItem("CT", "CTS"))
+        stp.FormalItems.Add(New MapSuite.Geocoding.FormalItem("CTS", "CTS"))
         stp.FormalItems.Add(New MapSuite.Geocoding.FormalItem("COVE", "CV"))
         stp.FormalItems.Add(New MapSuite.Geocoding.FormalItem("CV", "CV"))
         stp.FormalItems.Add(New MapSuite.Geocoding.FormalItem("COVES", "CVS"))

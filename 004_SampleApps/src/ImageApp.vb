@@ -45,6 +45,7 @@ Public Class ImageApp
         mMapEngine.GetMap(g, mCurrentExtent, myBitmap.Width, myBitmap.Height, Geometry.MapLengthUnits.Inches, 0)
         ' Releases the Graphics only. The bitmap stays alive as the PictureBox image.
         g.Dispose()
+        If PictureBox1.Image IsNot Nothing Then PictureBox1.Image.Dispose()
         PictureBox1.Image = myBitmap
 
     End Sub

@@ -131,6 +131,7 @@ Public Class LabelValueRenderersApp
         pthGrBrush.FocusScales = New PointF(0.1, 0.1)
         g.FillEllipse(pthGrBrush, rec)
         pthGrBrush.Dispose()
+        path.Dispose()
     End Sub
 
     Private Sub DrawMap()
@@ -138,6 +139,7 @@ Public Class LabelValueRenderersApp
         Dim g As Graphics = Graphics.FromImage(baseMap)
         mMapEngine.GetMap(g, mCurrentExtent, baseMap.Width, baseMap.Height, MapSuite.Geometry.MapLengthUnits.Meter, 0)
         g.Dispose()
+        If Me.PictureBox1.Image IsNot Nothing Then Me.PictureBox1.Image.Dispose()
         Me.PictureBox1.Image = baseMap
     End Sub
 

@@ -84,7 +84,7 @@ Public Class LayerInfoApp
             If ptsCount = 0 Then
                 left = PointF(ptsCount).X
                 right = PointF(ptsCount).X
-                bottom = PointF(ptsCount).Y
+                top = PointF(ptsCount).Y
                 bottom = PointF(ptsCount).Y
             End If
 
@@ -128,6 +128,7 @@ Public Class LayerInfoApp
         Dim mGrahics As Graphics = Graphics.FromImage(mBitMap)
         mMapEngine.GetMap(mGrahics, mCurrentExtent, mBitMap.Width, mBitMap.Height, Geometry.MapLengthUnits.Meter, 0)
         mGrahics.Dispose()
+        If PictureBox1.Image IsNot Nothing Then PictureBox1.Image.Dispose()
         PictureBox1.Image = mBitMap
     End Sub
 

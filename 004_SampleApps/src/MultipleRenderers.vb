@@ -106,6 +106,7 @@ Public Class MultipleRenderers
         mMapEngine.GetMap(tmpGraphics, mCurrentExtent, tmpBitmap.Width, tmpBitmap.Height, MapLengthUnits.Miles, 0)
         ' Only the Graphics is released here; the bitmap stays in use as the PictureBox image.
         tmpGraphics.Dispose()
+        If PictureBox1.Image IsNot Nothing Then PictureBox1.Image.Dispose()
         PictureBox1.Image = tmpBitmap
     End Sub
 

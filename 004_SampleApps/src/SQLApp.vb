@@ -78,6 +78,7 @@ Partial Public Class SQLApp
 
 		mMapEngine.GetMap(vGraphics, mCurrentExtent, vImage.Width, vImage.Height, MapSuite.Geometry.MapLengthUnits.DecimalDegrees, 0)
 		vGraphics.Dispose()
+		If PictureBox1.Image IsNot Nothing Then PictureBox1.Image.Dispose()
 		PictureBox1.Image = vImage
 	End Sub
 

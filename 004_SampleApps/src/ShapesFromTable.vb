@@ -23,6 +23,7 @@ Public Class ShapesFromTable
 
         ' This path is resolved from the working directory, not from the executable's folder.
         mLayer = New Layer("..\sampledata\usa\texas\texascounties.shp")
+        mMapEngine.Layers.Add(mLayer)
         mCurrentExtent = mLayer.Extent
         DataGrid1.DataSource = mLayer.SQLQuery("Select * from " & mLayer.ShapeName & " order by name", True, "RecID")
 
@@ -56,6 +57,7 @@ Public Class ShapesFromTable
         g.Dispose()
 
 
+        If PictureBox1.Image IsNot Nothing Then PictureBox1.Image.Dispose()
         PictureBox1.Image = bitmap
     End Sub
 

@@ -87,9 +87,11 @@ Public Class ShapesInfoApp
             ElseIf InStr(filename, GetType(MapSuite.Geometry.MultiLine).ToString) <> 0 Then
                 Dim aMultiLine As New MapSuite.Geometry.MultiLine
                 mShapes.Add(aMultiLine.FromXMLFile(filename))
+            Else
+                Continue For
             End If
-            ' One entry per file, numbered by the shapes count. UpdateInfo and the map labels both
-            ' rely on entry i pairing with item i + 1.
+            ' One entry per loaded shape, numbered by the shapes count. UpdateInfo and the map
+            ' labels both rely on entry i pairing with item i + 1.
             ComboBoxShapes.Items.Add("Shape " & mShapes.Count)
         Next
         DrawMap()
@@ -195,6 +197,7 @@ Public Class ShapesInfoApp
         mMapEngine.GetMap(mapGraphics, mCurrentExtent, mapBitmap.Width, mapBitmap.Height, MapSuite.Geometry.MapLengthUnits.Meters, 0)
         ' Released before the bitmap is shown, since drawing into it is finished.
         mapGraphics.Dispose()
+        If PictureBox1.Image IsNot Nothing Then PictureBox1.Image.Dispose()
         PictureBox1.Image = mapBitmap
     End Sub
 

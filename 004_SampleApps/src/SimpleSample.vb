@@ -31,6 +31,7 @@ Public Class SimpleSample
         mMapEngine.GetMap(g, mCurrentExtent, bm.Width, bm.Height, MapSuite.Geometry.MapLengthUnits.Meters, 0)
         ' The Graphics is released before the bitmap is shown.
         g.Dispose()
+        If PictureBox1.Image IsNot Nothing Then PictureBox1.Image.Dispose()
         PictureBox1.Image = bm
     End Sub
 

@@ -36,31 +36,37 @@ Partial Public Class StartUp
     Private Sub lnkValueRenderer_LinkClicked(ByVal sender As System.Object, ByVal e As System.Windows.Forms.LinkLabelLinkClickedEventArgs) Handles lnkValueRenderer.LinkClicked
         Dim sample As New ValueRenderersApp
         sample.ShowDialog()
+        sample.Dispose()
     End Sub
 
     Private Sub lnkClassBreakRenderer_LinkClicked(ByVal sender As System.Object, ByVal e As System.Windows.Forms.LinkLabelLinkClickedEventArgs) Handles lnkClassBreakRenderer.LinkClicked
         Dim sample As New ClassBreakRenderersApp
         sample.ShowDialog()
+        sample.Dispose()
     End Sub
 
     Private Sub lnkLabelValueRenderer_LinkClicked(ByVal sender As System.Object, ByVal e As System.Windows.Forms.LinkLabelLinkClickedEventArgs) Handles lnkLabelValueRenderer.LinkClicked
         Dim sample As New LabelValueRenderersApp
         sample.ShowDialog()
+        sample.Dispose()
     End Sub
 
     Private Sub lnkSymbolCollections_LinkClicked(ByVal sender As System.Object, ByVal e As System.Windows.Forms.LinkLabelLinkClickedEventArgs) Handles lnkSymbolCollections.LinkClicked
         Dim sample As New SymbolCollectionApp
         sample.ShowDialog()
+        sample.Dispose()
     End Sub
 
     Private Sub lnkCustomRenderer_LinkClicked(ByVal sender As System.Object, ByVal e As System.Windows.Forms.LinkLabelLinkClickedEventArgs) Handles lnkCustomRenderer.LinkClicked
         Dim sample As New CustomSymbolsApp
         sample.ShowDialog()
+        sample.Dispose()
     End Sub
 
     Private Sub lnkMultipleRenderers_LinkClicked(ByVal sender As System.Object, ByVal e As System.Windows.Forms.LinkLabelLinkClickedEventArgs) Handles lnkMultipleRenderers.LinkClicked
         Dim sample As New MultipleRenderers
         sample.ShowDialog()
+        sample.Dispose()
     End Sub
 
 #End Region
@@ -86,6 +92,7 @@ Partial Public Class StartUp
     Private Sub lnkInformation_LinkClicked(ByVal sender As System.Object, ByVal e As System.Windows.Forms.LinkLabelLinkClickedEventArgs) Handles lnkInformation.LinkClicked
         Dim sample As New ShapesInfoApp
         sample.ShowDialog()
+        sample.Dispose()
     End Sub
 
     Private Sub lnkDistance_LinkClicked(ByVal sender As System.Object, ByVal e As System.Windows.Forms.LinkLabelLinkClickedEventArgs)
@@ -102,6 +109,7 @@ Partial Public Class StartUp
     Private Sub lnkLayerInformation_LinkClicked(ByVal sender As System.Object, ByVal e As System.Windows.Forms.LinkLabelLinkClickedEventArgs) Handles lnkLayerInformation.LinkClicked
         Dim sample As New LayerInfoApp
         sample.ShowDialog()
+        sample.Dispose()
     End Sub
 
     Private Sub lnkSelected_LinkClicked(ByVal sender As System.Object, ByVal e As System.Windows.Forms.LinkLabelLinkClickedEventArgs)
@@ -111,6 +119,7 @@ Partial Public Class StartUp
     Private Sub lnkLayerDescription_LinkClicked(ByVal sender As System.Object, ByVal e As System.Windows.Forms.LinkLabelLinkClickedEventArgs) Handles lnkLayerDescription.LinkClicked
         Dim sample As New LayerDescriptionApp
         sample.ShowDialog()
+        sample.Dispose()
     End Sub
 
     Private Sub lnkShapesFromLayer_LinkClicked(ByVal sender As System.Object, ByVal e As System.Windows.Forms.LinkLabelLinkClickedEventArgs)
@@ -120,6 +129,7 @@ Partial Public Class StartUp
     Private Sub lnkShapesFromTable_LinkClicked(ByVal sender As System.Object, ByVal e As System.Windows.Forms.LinkLabelLinkClickedEventArgs) Handles lnkShapesFromTable.LinkClicked
         Dim sample As New ShapesFromTable
         sample.ShowDialog()
+        sample.Dispose()
     End Sub
 
 #End Region
@@ -148,6 +158,7 @@ Partial Public Class StartUp
     Private Sub lnkSQLQuery_LinkClicked(ByVal sender As System.Object, ByVal e As System.Windows.Forms.LinkLabelLinkClickedEventArgs) Handles lnkSQLQuery.LinkClicked
         Dim sample As New SQLApp
         sample.ShowDialog()
+        sample.Dispose()
     End Sub
 
     Private Sub lnkCombinationQuery_LinkClicked(ByVal sender As System.Object, ByVal e As System.Windows.Forms.LinkLabelLinkClickedEventArgs)
@@ -164,6 +175,7 @@ Partial Public Class StartUp
     Private Sub lnkThresholds_LinkClicked(ByVal sender As System.Object, ByVal e As System.Windows.Forms.LinkLabelLinkClickedEventArgs) Handles lnkThresholds.LinkClicked
         Dim sample As New BaseSampleApp
         sample.ShowDialog()
+        sample.Dispose()
     End Sub
 
     Private Sub lnkMapEvents_LinkClicked(ByVal sender As System.Object, ByVal e As System.Windows.Forms.LinkLabelLinkClickedEventArgs)
@@ -181,6 +193,7 @@ Partial Public Class StartUp
     Private Sub lnkStreetMap_LinkClicked(ByVal sender As System.Object, ByVal e As System.Windows.Forms.LinkLabelLinkClickedEventArgs) Handles lnkStreetMap.LinkClicked
         Dim sample As New StreetMapApp
         sample.ShowDialog()
+        sample.Dispose()
     End Sub
 
     ''' <summary>
@@ -189,16 +202,19 @@ Partial Public Class StartUp
     Private Sub lnkImageLayer_LinkClicked(ByVal sender As System.Object, ByVal e As System.Windows.Forms.LinkLabelLinkClickedEventArgs) Handles lnkImageLayer.LinkClicked
         Dim sample As New ImageApp
         sample.ShowDialog()
+        sample.Dispose()
     End Sub
 
     Private Sub lnkSimpleSample_LinkClicked(ByVal sender As System.Object, ByVal e As System.Windows.Forms.LinkLabelLinkClickedEventArgs) Handles lnkSimpleSample.LinkClicked
         Dim sample As New SimpleSample
         sample.ShowDialog()
+        sample.Dispose()
     End Sub
 
     Private Sub lnkZooming_LinkClicked(ByVal sender As System.Object, ByVal e As System.Windows.Forms.LinkLabelLinkClickedEventArgs) Handles lnkZooming.LinkClicked
         Dim sample As New ZoomingApp
         sample.ShowDialog()
+        sample.Dispose()
     End Sub
 
     Private Sub lnkUnion_LinkClicked(ByVal sender As System.Object, ByVal e As System.Windows.Forms.LinkLabelLinkClickedEventArgs)
@@ -214,6 +230,7 @@ Partial Public Class StartUp
     Private Sub lnkGeoCoder_LinkClicked(ByVal sender As System.Object, ByVal e As System.Windows.Forms.LinkLabelLinkClickedEventArgs) Handles lnkGeoCoder.LinkClicked
         Dim sample As New GeoCoderApp
         sample.ShowDialog()
+        sample.Dispose()
     End Sub
 
     ''' <summary>

@@ -60,6 +60,7 @@ Public Class StreetMapApp
         Dim xGraphics As Graphics = Graphics.FromImage(xBitMap)
         mMapEngine.GetMap(xGraphics, mCurrentExtent, xBitMap.Width, xBitMap.Height, MapSuite.Geometry.MapLengthUnits.FeetInternationalSurvey, 0)
         xGraphics.Dispose()
+        If PictureBox1.Image IsNot Nothing Then PictureBox1.Image.Dispose()
         PictureBox1.Image = xBitMap
     End Sub
 
@@ -174,11 +175,11 @@ Public Class StreetMapApp
                 Dim xCFCCs As New MapSuite.SymbolValueCollection
                 Dim a11 As New Pen(Color.Black, 10)
                 a11.EndCap = Drawing2D.LineCap.Round
-                a11.EndCap = Drawing2D.LineCap.Round
+                a11.StartCap = Drawing2D.LineCap.Round
                 xCFCCs.Add(New MapSuite.SymbolValueRenderer.Value("A11", New MapSuite.LineSymbol(a11)))
                 Dim a3X As New Pen(Color.Black, 6)
-                a11.EndCap = Drawing2D.LineCap.Round
-                a11.EndCap = Drawing2D.LineCap.Round
+                a3X.EndCap = Drawing2D.LineCap.Round
+                a3X.StartCap = Drawing2D.LineCap.Round
                 xCFCCs.Add(New MapSuite.SymbolValueRenderer.Value("A25", New MapSuite.LineSymbol(a3X)))
                 xCFCCs.Add(New MapSuite.SymbolValueRenderer.Value("A21", New MapSuite.LineSymbol(a3X)))
                 xCFCCs.Add(New MapSuite.SymbolValueRenderer.Value("A35", New MapSuite.LineSymbol(a3X)))
@@ -289,8 +290,8 @@ Public Class StreetMapApp
                 xSecond2.StartCap = Drawing2D.LineCap.Round
 
                 Dim xFirst2 As New Pen(Color.Yellow, 3)
-                xSecond2.EndCap = Drawing2D.LineCap.Round
-                xSecond2.StartCap = Drawing2D.LineCap.Round
+                xFirst2.EndCap = Drawing2D.LineCap.Round
+                xFirst2.StartCap = Drawing2D.LineCap.Round
 
                 xCFCCs22.Add(New MapSuite.SymbolValueRenderer.Value("A35", New MapSuite.LineSymbol(xSecond2)))
                 xCFCCs22.Add(New MapSuite.SymbolValueRenderer.Value("A31", New MapSuite.LineSymbol(xFirst2)))

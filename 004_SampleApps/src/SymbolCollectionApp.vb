@@ -81,6 +81,7 @@ Partial Public Class SymbolCollectionApp
         Dim g As Graphics = Graphics.FromImage(bitMap)
         mMapEngine.GetMap(g, mCurrentExtent, bitMap.Width, bitMap.Height, MapLengthUnits.DecimalDegrees, 0)
         g.Dispose()
+        If PictureBox1.Image IsNot Nothing Then PictureBox1.Image.Dispose()
         PictureBox1.Image = bitMap
     End Sub
 

@@ -131,6 +131,7 @@ Partial Public Class ValueRenderersApp
         mMapEngine.GetMap(mGraphics, mCurrentExtent, mBitmap.Width, mBitmap.Height, MapLengthUnits.Feet, 0)
         mGraphics.Dispose()
 
+        If PictureBox1.Image IsNot Nothing Then PictureBox1.Image.Dispose()
         PictureBox1.Image = mBitmap
     End Sub
 

@@ -22,7 +22,10 @@ Public Class JobTests
         Assert.IsType(Of LayerInfoApp)(FormOpenedBy(menu.lnkLayerInformation))
         Assert.IsType(Of ShapesFromTable)(FormOpenedBy(menu.lnkShapesFromTable))
         Assert.IsType(Of SQLApp)(FormOpenedBy(menu.lnkSQLQuery))
-        Assert.IsType(Of StreetMapApp)(FormOpenedBy(menu.lnkStreetMap))
+        ' A closed demo is disposed, so its window handles go with it.
+        Dim streetMap As Form = FormOpenedBy(menu.lnkStreetMap)
+        Assert.IsType(Of StreetMapApp)(streetMap)
+        Assert.True(streetMap.IsDisposed)
         Assert.IsType(Of ImageApp)(FormOpenedBy(menu.lnkImageLayer))
         Assert.IsType(Of GeoCoderApp)(FormOpenedBy(menu.lnkGeoCoder))
         menu.cmdClose.PerformClick()
@@ -82,6 +85,9 @@ Public Class JobTests
         Next
         Dim streets As Image = demo.PictureBox1.Image
         Assert.True(CountOf(streets, Color.DarkGreen) > 100)
+        ' The black casing of the A35 streets is rounded at the ends: Guadalupe St starts at 30.26.
+        Dim guadalupe As Point = PixelOf(demo.PictureBox1, demo.StatusBar1, New PointR(-97.742, 30.26))
+        Assert.True(CountIn(streets, New Rectangle(guadalupe.X - 3, guadalupe.Y + 1, 7, 3), Color.Black) > 2)
         ' The star is drawn after the layers, at the centre the clicks kept it in.
         Assert.Equal(Color.Red.ToArgb(), CType(streets, Bitmap).GetPixel(streets.Width \ 2, streets.Height \ 2).ToArgb())
         demo.Close()
@@ -94,6 +100,16 @@ Public Class JobTests
         ' The world layer spans -141 to -35 degrees, so the middle of the map is 88 degrees west.
         MouseMoveAt(demo.PictureBox1, demo.PictureBox1.Width \ 2, demo.PictureBox1.Height \ 2)
         Assert.StartsWith("-88°00'00.00""  ", demo.lblXY.Text)
+        ' A redraw releases the map it replaces.
+        Dim shown As Image = demo.PictureBox1.Image
+        ClickTool(demo.ToolBar1, "FE")
+        Dim released As Boolean = False
+        Try
+            Dim width As Integer = shown.Width
+        Catch ex As ArgumentException
+            released = True
+        End Try
+        Assert.True(released)
         demo.Close()
     End Sub
 
@@ -106,6 +122,12 @@ Public Class JobTests
         demo.btnZoom.PerformClick()
         Assert.Equal(demo.PictureBox1.Width, StateWidthInMiddleRow(demo.PictureBox1.Image))
         demo.txtZoomOut.Text = "50"
+        demo.btnZoomOut.PerformClick()
+        Assert.InRange(StateWidthInMiddleRow(demo.PictureBox1.Image), utahWidth / 0.75 - 2, utahWidth / 0.75 + 2)
+        ' A blank or wordy percentage zooms by nothing.
+        demo.txtZoomInPct.Text = ""
+        demo.btnZoom.PerformClick()
+        demo.txtZoomOut.Text = "half"
         demo.btnZoomOut.PerformClick()
         Assert.InRange(StateWidthInMiddleRow(demo.PictureBox1.Image), utahWidth / 0.75 - 2, utahWidth / 0.75 + 2)
         demo.Close()
@@ -207,6 +229,9 @@ Public Class JobTests
         Next
         Assert.Equal({True, False, True}, named)
         Assert.InRange(CountOf(map, Color.Red), 1, 180)
+        ' The black casing of the A35 streets is rounded at the ends: Guadalupe St starts at 30.26.
+        Dim guadalupe As Point = PixelOf(demo.PictureBox1, demo.StatusBar1, New PointR(-97.742, 30.26))
+        Assert.True(CountIn(map, New Rectangle(guadalupe.X - 3, guadalupe.Y + 1, 7, 3), Color.Black) > 2)
 
         ClickTool(demo.ToolBar1, "ZI")
         For click As Integer = 1 To 6
@@ -265,6 +290,8 @@ Public Class JobTests
         demo.DataGrid1.CurrentCell = New DataGridCell(3, 0)
         Dim one As Integer = CountOf(demo.PictureBox1.Image, Color.Bisque)
         Assert.True(one > 100)
+        ' The other counties are drawn beneath the picks.
+        Assert.True(CountOf(demo.PictureBox1.Image, Color.LightGray) > one * 10)
         demo.DataGrid1.CurrentCell = New DataGridCell(20, 0)
         Assert.InRange(CountOf(demo.PictureBox1.Image, Color.Bisque), one * 2 - 50, one * 2 + 50)
         demo.Close()
@@ -295,7 +322,15 @@ Public Class JobTests
 
     <Fact>
     Public Sub InformationMeasuresEachShapeInTheChosenUnits()
-        Dim demo As ShapesInfoApp = Open(Of ShapesInfoApp)()
+        ' A file of no shape type in the xml folder adds no entry.
+        UseProgramFolder()
+        IO.File.WriteAllText("../sampledata/xml/notes.txt", "")
+        Dim demo As ShapesInfoApp
+        Try
+            demo = Open(Of ShapesInfoApp)()
+        Finally
+            IO.File.Delete("../sampledata/xml/notes.txt")
+        End Try
         Assert.Equal(7, demo.ComboBoxShapes.Items.Count)
         Dim areas As Integer = 0, lines As Integer = 0, points As Integer = 0
         For shape As Integer = 0 To 6
