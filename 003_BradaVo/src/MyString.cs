@@ -14,13 +14,10 @@ internal class MyString
 		this.pAStr = null;
 		try
 		{
-			IntPtr hGlobal = Marshal.StringToHGlobalAnsi(str);
-			IntPtr value = hGlobal;
-			IntPtr ansiPtr = value;
+			IntPtr ansiPtr = Marshal.StringToHGlobalAnsi(str);
 			sbyte* ptr = (sbyte*)ansiPtr.ToPointer();
 			int length = (int)Module.strlen(ptr);
-			sbyte* buffer = (sbyte*)Module.@new((uint)(length + 1));
-			this.pAStr = buffer;
+			this.pAStr = (sbyte*)Module.@new((uint)(length + 1));
 			Module.strcpy(this.pAStr, ptr);
 			Marshal.FreeHGlobal(ansiPtr);
 		}
@@ -34,7 +31,6 @@ internal class MyString
 	/// </summary>
 	public unsafe sbyte* GetAnsiCharArray()
 	{
-		sbyte* result = this.pAStr;
-		return result;
+		return this.pAStr;
 	}
 }

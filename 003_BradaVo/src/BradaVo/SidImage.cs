@@ -19,8 +19,7 @@ namespace BradaVo
 		/// </summary>
 		public Bitmap GetBitmap(int cx, int cy, int width, int height)
 		{
-			Bitmap result = this.GetBitmap(cx, cy, width, height, 0);
-			return result;
+			return this.GetBitmap(cx, cy, width, height, 0);
 		}
 
 		/// <summary>
@@ -35,8 +34,7 @@ namespace BradaVo
 			{
 				bitmap.Save(filename, ImageFormat.Bmp);
 			}
-			Bitmap result = bitmap;
-			return result;
+			return bitmap;
 		}
 
 		public Bitmap GetScaledBitmap(int cx, int cy, int width, int height, int destWidth, int destHeight)
@@ -51,8 +49,8 @@ namespace BradaVo
 			}
 			else
 			{
-				double xRatio = (double)destWidth / (double)width;
-				double yRatio = (double)destHeight / (double)height;
+				double xRatio = (double)destWidth / width;
+				double yRatio = (double)destHeight / height;
 				double largerRatio;
 				// The larger ratio picks the finer of the two levels, so neither axis is upsampled
 				// more than the other needs.
@@ -65,10 +63,9 @@ namespace BradaVo
 					largerRatio = yRatio;
 				}
 				int level;
-				double tmpScale = largerRatio;
 				// Example: width 1000, destWidth 300 gives ratio 0.3, log2 of about -1.74, level
 				// -1 after truncation toward zero.
-				level = this.GetLevel(tmpScale);
+				level = this.GetLevel(largerRatio);
 				bitmap = this.GetBitmap(cx, cy, width, height, level);
 				if (bitmap == null)
 				{
@@ -76,9 +73,7 @@ namespace BradaVo
 				}
 				else
 				{
-					Size sz;
-					sz = default(Size);
-					sz = new Size(destWidth, destHeight);
+					Size sz = new Size(destWidth, destHeight);
 					Bitmap destBmap;
 					// Stretches to exactly destWidth x destHeight; aspect ratio is not preserved
 					// when the two ratios differ.
@@ -98,8 +93,7 @@ namespace BradaVo
 			{
 				bitmap.Save(filename, ImageFormat.Bmp);
 			}
-			Bitmap result = bitmap;
-			return result;
+			return bitmap;
 		}
 
 		[return: MarshalAs(UnmanagedType.U1)]
@@ -119,7 +113,7 @@ namespace BradaVo
 				{
 					// Keeps only the low byte of each UTF-16 char, so non-ASCII characters do not
 					// reach the decoder unchanged.
-					buffer[(int)index] = (sbyte)pwd[(int)index];
+					buffer[index] = (sbyte)pwd[index];
 					index += 1;
 				}
 				// The native side reads a null-terminated string; the buffer holds length + 1
@@ -129,8 +123,7 @@ namespace BradaVo
 				// Freed with the matching native delete after the call, whatever the result.
 				Module.delete(buffer);
 			}
-			bool flag = result;
-			return flag;
+			return result;
 		}
 
 		public unsafe int GetWidth()
@@ -140,8 +133,7 @@ namespace BradaVo
 			{
 				width = Module._GetWidth(this.m_SidFile);
 			}
-			int result = width;
-			return result;
+			return width;
 		}
 
 		public unsafe int GetHeight()
@@ -151,8 +143,7 @@ namespace BradaVo
 			{
 				height = Module._GetHeight(this.m_SidFile);
 			}
-			int result = height;
-			return result;
+			return height;
 		}
 
 		public unsafe int GetMaxLevel()
@@ -162,8 +153,7 @@ namespace BradaVo
 			{
 				maxLevel = Module._GetMaxLevel(this.m_SidFile);
 			}
-			int result = maxLevel;
-			return result;
+			return maxLevel;
 		}
 
 		[return: MarshalAs(UnmanagedType.U1)]
@@ -174,8 +164,7 @@ namespace BradaVo
 			{
 				result = Module._IsFileLoaded(this.m_SidFile);
 			}
-			bool flag = result;
-			return flag;
+			return result;
 		}
 
 		[return: MarshalAs(UnmanagedType.U1)]
@@ -186,8 +175,7 @@ namespace BradaVo
 			{
 				result = Module._HasWorldInfo(this.m_SidFile);
 			}
-			bool flag = result;
-			return flag;
+			return result;
 		}
 
 		[return: MarshalAs(UnmanagedType.U1)]
@@ -198,8 +186,7 @@ namespace BradaVo
 			{
 				result = Module._IsLocked(this.m_SidFile);
 			}
-			bool flag = result;
-			return flag;
+			return result;
 		}
 
 		/// <summary>
@@ -207,8 +194,7 @@ namespace BradaVo
 		/// </summary>
 		private double GetScale(int level)
 		{
-			double result = 1.0 * Math.Pow(2.0, (double)level);
-			return result;
+			return 1.0 * Math.Pow(2.0, level);
 		}
 
 		/// <summary>
@@ -221,8 +207,7 @@ namespace BradaVo
 			double value = Math.Log10(scale);
 			double logTwo = Math.Log10(2.0);
 			result = (int)(value / logTwo);
-			int result2 = result;
-			return result2;
+			return result;
 		}
 	}
 }

@@ -48,8 +48,7 @@ namespace BradaVo
 					Module.delete(region);
 				}
 			}
-			Bitmap result = bitmap;
-			return result;
+			return bitmap;
 		}
 
 		/// <summary>
