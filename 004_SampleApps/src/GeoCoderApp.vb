@@ -18,7 +18,7 @@ Partial Public Class GeoCoderApp
         InitializeComponent()
     End Sub
 
-    Private Sub StreetMapApp_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub GeoCoderApp_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         ' Each PrepareLayer call registers its layer under its ShapeName and redraws. This order
         ' is the order of the engine's Layers collection, which the positional lookups below
         ' depend on.
@@ -158,7 +158,7 @@ Partial Public Class GeoCoderApp
             ' A11 is drawn 10 wide in black, then 8 wide in dark orange, then with a default black
             ' pen. Keep that order when adding or moving renderers.
             Case "austinstreets"
-                Dim _thr As New Threshold(100, 2.5)
+                thres = New Threshold(100, 2.5)
 
                 'symbol render 1
                 'first symbolrenderer - first rule
@@ -176,7 +176,7 @@ Partial Public Class GeoCoderApp
                 sr.Add(New SymbolValueRenderer.Value("A31", New MapSuite.LineSymbol(pi15)))
 
                 ' Features whose cfcc value is not listed get nothing from this renderer.
-                Dim rrr As New SymbolValueRenderer("cfcc", sr)
+                Dim svr As New SymbolValueRenderer("cfcc", sr)
 
                 'symbol render 2
                 'second symbolrenderer - second rule
@@ -199,19 +199,19 @@ Partial Public Class GeoCoderApp
                 sr2.Add(New SymbolValueRenderer.Value("A35", New MapSuite.LineSymbol(pi2_2)))
                 sr2.Add(New SymbolValueRenderer.Value("A31", New MapSuite.LineSymbol(pi3)))
 
-                Dim rrr2 As New SymbolValueRenderer("cfcc", sr2)
+                Dim svr2 As New SymbolValueRenderer("cfcc", sr2)
 
                 'third symbolrenderer - third rule
                 Dim sr3 As New SymbolValueCollection
 
                 sr3.Add(New SymbolValueRenderer.Value("A11", New MapSuite.LineSymbol(New Pen(System.Drawing.Color.Black))))
-                Dim rrr3 As New SymbolValueRenderer("cfcc", sr3)
+                Dim svr3 As New SymbolValueRenderer("cfcc", sr3)
                 ' The adding order here sets the casing-then-fill layering described above.
-                _thr.SymbolRenderers.Add(rrr)
-                _thr.SymbolRenderers.Add(rrr2)
-                _thr.SymbolRenderers.Add(rrr3)
+                thres.SymbolRenderers.Add(svr)
+                thres.SymbolRenderers.Add(svr2)
+                thres.SymbolRenderers.Add(svr3)
 
-                Dim lr As New LabelValueCollection
+                Dim lvc As New LabelValueCollection
                 Dim ts As New TextSymbol
                 Dim ts_1 As New TextSymbol
                 Dim ts_2 As New TextSymbol
@@ -222,32 +222,32 @@ Partial Public Class GeoCoderApp
                 ' before the street type, as in "Mo-Pac  Expy". An icon appears only where the
                 ' field text matches the value as written.
                 ts.PointSymbol = New MapSuite.PointSymbol(New System.Drawing.Bitmap("../sampledata/icons/35IH.gif"))
-                lr.Add(New LabelValueRenderer.LabelValue("I-35", ts))
+                lvc.Add(New LabelValueRenderer.LabelValue("I-35", ts))
 
                 ts_1.PointSymbol = New MapSuite.PointSymbol(New System.Drawing.Bitmap("../sampledata/icons/1Road.gif"))
-                lr.Add(New LabelValueRenderer.LabelValue("Mo-Pac  Expy", ts_1))
+                lvc.Add(New LabelValueRenderer.LabelValue("Mo-Pac  Expy", ts_1))
 
                 ts_2.PointSymbol = New MapSuite.PointSymbol(New System.Drawing.Bitmap("../sampledata/icons/183Road.gif"))
                 ' Several road names share ts_2, so they all show the same shield image.
-                lr.Add(New LabelValueRenderer.LabelValue("Anderson  Ln", ts_2))
-                lr.Add(New LabelValueRenderer.LabelValue("United States Highway 183", ts_2))
-                lr.Add(New LabelValueRenderer.LabelValue("Ed Bluestein  Blvd", ts_2))
-                lr.Add(New LabelValueRenderer.LabelValue("Bastrop  Hwy", ts_2))
+                lvc.Add(New LabelValueRenderer.LabelValue("Anderson  Ln", ts_2))
+                lvc.Add(New LabelValueRenderer.LabelValue("United States Highway 183", ts_2))
+                lvc.Add(New LabelValueRenderer.LabelValue("Ed Bluestein  Blvd", ts_2))
+                lvc.Add(New LabelValueRenderer.LabelValue("Bastrop  Hwy", ts_2))
 
                 ts_3.PointSymbol = New MapSuite.PointSymbol(New System.Drawing.Bitmap("../sampledata/icons/290Road.gif"))
-                lr.Add(New LabelValueRenderer.LabelValue("United States Highway 290", ts_3))
+                lvc.Add(New LabelValueRenderer.LabelValue("United States Highway 290", ts_3))
 
                 ts_4.PointSymbol = New MapSuite.PointSymbol(New System.Drawing.Bitmap("../sampledata/icons/111Road.gif"))
-                lr.Add(New LabelValueRenderer.LabelValue("Airport  Blvd", ts_4))
+                lvc.Add(New LabelValueRenderer.LabelValue("Airport  Blvd", ts_4))
                 ' This renderer is reused in the zoomed-in threshold, so the shields show in both
                 ' ranges.
-                Dim lvr As New LabelValueRenderer("Name", "Name", lr)
-                _thr.LabelRenderers.Add(lvr)
+                Dim lvr As New LabelValueRenderer("Name", "Name", lvc)
+                thres.LabelRenderers.Add(lvr)
 
-                _thr.DefaultLabeler.AllowDuplicate = False
-                _thr.DefaultLabeler.Randomize = True
+                thres.DefaultLabeler.AllowDuplicate = False
+                thres.DefaultLabeler.Randomize = True
 
-                Layer.Thresholds.Add(_thr)
+                Layer.Thresholds.Add(thres)
 
                 ' The zoomed-in band adds minor classes (A41, A51, A63, A64, A74) that the wider
                 ' band does not draw at all.
@@ -269,7 +269,7 @@ Partial Public Class GeoCoderApp
 
                 ' This renderer gives a 5-wide black casing to minor classes. Later renderers in
                 ' this threshold draw narrower coloured lines inside it.
-                Dim rrr0 As New SymbolValueRenderer("cfcc", sr0)
+                Dim svr0 As New SymbolValueRenderer("cfcc", sr0)
 
                 'symbol render 2
                 'second symbolrenderer - second rule
@@ -289,7 +289,7 @@ Partial Public Class GeoCoderApp
                 sr1.Add(New SymbolValueRenderer.Value("A35", New MapSuite.LineSymbol(pi0_2)))
                 sr1.Add(New SymbolValueRenderer.Value("A31", New MapSuite.LineSymbol(pi0_3)))
                 sr1.Add(New SymbolValueRenderer.Value("A41", New MapSuite.LineSymbol(pi0_1)))
-                Dim rrr1 As New SymbolValueRenderer("cfcc", sr1)
+                Dim svr1 As New SymbolValueRenderer("cfcc", sr1)
 
 
                 'third symbolrenderer - third rule
@@ -306,7 +306,7 @@ Partial Public Class GeoCoderApp
                 sr0_2.Add(New SymbolValueRenderer.Value("A25", New MapSuite.LineSymbol(pi00_1)))
                 sr0_2.Add(New SymbolValueRenderer.Value("A21", New MapSuite.LineSymbol(pi00_1)))
 
-                Dim rrr0_2 As New SymbolValueRenderer("cfcc", sr0_2)
+                Dim svr0_2 As New SymbolValueRenderer("cfcc", sr0_2)
 
                 'fourth symbolrenderer - fourth rule
                 Dim sr0_3 As New SymbolValueCollection
@@ -321,19 +321,19 @@ Partial Public Class GeoCoderApp
                 sr0_3.Add(New SymbolValueRenderer.Value("A11", New MapSuite.LineSymbol(pi11)))
                 sr0_3.Add(New SymbolValueRenderer.Value("A25", New MapSuite.LineSymbol(pi11_1)))
                 sr0_3.Add(New SymbolValueRenderer.Value("A21", New MapSuite.LineSymbol(pi11_1)))
-                ' A63 and A64 get 3-wide coloured lines over the 5-wide black casing from rrr0.
+                ' A63 and A64 get 3-wide coloured lines over the 5-wide black casing from svr0.
                 sr0_3.Add(New SymbolValueRenderer.Value("A63", New MapSuite.LineSymbol(New Pen(System.Drawing.Color.LightGreen, 3))))
                 sr0_3.Add(New SymbolValueRenderer.Value("A64", New MapSuite.LineSymbol(New Pen(System.Drawing.Color.LightBlue, 3))))
-                Dim rrr0_3 As New SymbolValueRenderer("cfcc", sr0_3)
+                Dim svr0_3 As New SymbolValueRenderer("cfcc", sr0_3)
 
                 'fifth symbolrenderer - fifth rule
                 Dim sr4 As New SymbolValueCollection
                 sr4.Add(New SymbolValueRenderer.Value("A11", New MapSuite.LineSymbol(New Pen(System.Drawing.Color.Black))))
-                Dim rrr4 As New SymbolValueRenderer("cfcc", sr4)
+                Dim svr4 As New SymbolValueRenderer("cfcc", sr4)
 
-                Dim lrrr As New MapSuite.LabelRenderer()
-                lrrr.Active = True
-                lrrr.TextFieldName = "name"
+                Dim lr As New MapSuite.LabelRenderer()
+                lr.Active = True
+                lr.TextFieldName = "name"
                 Dim ts_5 As New TextSymbol
                 With ts_5
                     ' The mask uses the same LightGoldenrodYellow as CanvasColor in the Load
@@ -347,18 +347,18 @@ Partial Public Class GeoCoderApp
                     .YOffset = 0
                 End With
 
-                lrrr.Symbols.Add(ts_5)
+                lr.Symbols.Add(ts_5)
 
                 ' Both label renderers are added. Every street gets a masked name label, and the
                 ' listed roads also get their shield.
-                thr.LabelRenderers.Add(lrrr)
+                thr.LabelRenderers.Add(lr)
                 thr.LabelRenderers.Add(lvr)
 
-                thr.SymbolRenderers.Add(rrr0)
-                thr.SymbolRenderers.Add(rrr1)
-                thr.SymbolRenderers.Add(rrr0_2)
-                thr.SymbolRenderers.Add(rrr0_3)
-                thr.SymbolRenderers.Add(rrr4)
+                thr.SymbolRenderers.Add(svr0)
+                thr.SymbolRenderers.Add(svr1)
+                thr.SymbolRenderers.Add(svr0_2)
+                thr.SymbolRenderers.Add(svr0_3)
+                thr.SymbolRenderers.Add(svr4)
                 thr.DefaultLabeler.AllowDuplicate = False
                 thr.DefaultLabeler.Randomize = True
                 Layer.Thresholds.Add(thr)
@@ -418,8 +418,8 @@ Partial Public Class GeoCoderApp
         ' follow the order the designer adds them: DMS, decimal degrees, then canvas pixels.
         Dim worldPoint As MapSuite.Geometry.PointR = Me.mMapEngine.ToWorldCoordinate(e.X, e.Y, PictureBox1.Width, PictureBox1.Height)
         Me.StatusBar1.Panels.Item(0).Text = DecimalDegrees.DecimalDegreesToDMS(worldPoint)
-        Me.StatusBar1.Panels.Item(1).Text = "X: " & CStr(worldPoint.X) & "  Y: " & CStr(worldPoint.Y)
-        Me.StatusBar1.Panels.Item(2).Text = "X: " & CStr(e.X) & "  Y: " & CStr(e.Y)
+        Me.StatusBar1.Panels.Item(1).Text = "X: " & worldPoint.X & "  Y: " & worldPoint.Y
+        Me.StatusBar1.Panels.Item(2).Text = "X: " & e.X & "  Y: " & e.Y
     End Sub
 
     ''' <summary>
@@ -488,9 +488,8 @@ Partial Public Class GeoCoderApp
         'code to set down all other buttons
 
         For Each btn As ToolBarButton In Me.ToolBar1.Buttons
-            ' Is and = share precedence and group left to right, so this reads as (btn Is
-            ' e.Button) = False. Every button except the one just clicked is released.
-            If btn Is e.Button = False Then
+            ' Every button except the one just clicked is released.
+            If btn IsNot e.Button Then
                 btn.Pushed = False
             End If
         Next
@@ -1166,9 +1165,9 @@ Partial Public Class GeoCoderApp
             ' The cast assumes every BaseShape in the result is a MultiLine. The envelope is
             ' scaled up so the chosen street is shown with its surroundings rather than edge to
             ' edge.
-            Dim selectEnveople As RectangleR = CType(myTable.Rows(Me.DataGrid1.CurrentRowIndex)("BaseShape"), MultiLine).Envelope.ToRectangleR
-            selectEnveople.ScaleUp(200)
-            Me.mCurrentExtent = selectEnveople
+            Dim selectEnvelope As RectangleR = CType(myTable.Rows(Me.DataGrid1.CurrentRowIndex)("BaseShape"), MultiLine).Envelope.ToRectangleR
+            selectEnvelope.ScaleUp(200)
+            Me.mCurrentExtent = selectEnvelope
             ' Clearing the old selection first leaves only the current match drawn in the red
             ' SelectSymbols style set in the Load handler.
             Me.mMapEngine.Layers.Item("austinstreets").Deselects()

@@ -125,9 +125,9 @@ Public Class LayerInfoApp
         ' A new bitmap the size of the picture box is drawn on each redraw and replaces the shown
         ' image.
         Dim mBitMap As New Bitmap(PictureBox1.Width, PictureBox1.Height)
-        Dim mGrahics As Graphics = Graphics.FromImage(mBitMap)
-        mMapEngine.GetMap(mGrahics, mCurrentExtent, mBitMap.Width, mBitMap.Height, Geometry.MapLengthUnits.Meter, 0)
-        mGrahics.Dispose()
+        Dim mGraphics As Graphics = Graphics.FromImage(mBitMap)
+        mMapEngine.GetMap(mGraphics, mCurrentExtent, mBitMap.Width, mBitMap.Height, Geometry.MapLengthUnits.Meter, 0)
+        mGraphics.Dispose()
         If PictureBox1.Image IsNot Nothing Then PictureBox1.Image.Dispose()
         PictureBox1.Image = mBitMap
     End Sub

@@ -426,12 +426,12 @@ Public Class StreetMapApp
     Private Sub PictureBox1_MouseMove(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles PictureBox1.MouseMove
         ' No extent is passed here, so the result depends on state held inside mMapEngine, not on
         ' mCurrentExtent.
-        Dim _TempPoint As MapSuite.Geometry.PointR = mMapEngine.ToWorldCoordinate(e.X, e.Y, PictureBox1.Width, PictureBox1.Height)
+        Dim worldPoint As MapSuite.Geometry.PointR = mMapEngine.ToWorldCoordinate(e.X, e.Y, PictureBox1.Width, PictureBox1.Height)
         'Show both coordinate formats
-        StatusBar1.Panels.Item(0).Text = MapSuite.Geometry.DecimalDegrees.DecimalDegreesToDMS(_TempPoint)
+        StatusBar1.Panels.Item(0).Text = MapSuite.Geometry.DecimalDegrees.DecimalDegreesToDMS(worldPoint)
         ' Panels 0 to 2 follow the order given to StatusBar1.Panels.AddRange: DMS, decimal
         ' degrees, canvas pixels.
-        StatusBar1.Panels.Item(1).Text = "X: " & _TempPoint.X & "  Y: " & _TempPoint.Y
+        StatusBar1.Panels.Item(1).Text = "X: " & worldPoint.X & "  Y: " & worldPoint.Y
         StatusBar1.Panels.Item(2).Text = "X: " & e.X & "  Y: " & e.Y
     End Sub
 
@@ -450,13 +450,13 @@ Public Class StreetMapApp
                     Case "ZI"
                         ' e.X and e.Y are PictureBox1 pixel coordinates. The new extent replaces
                         ' the current one before the redraw.
-                        mCurrentExtent = mMapEngine.ZoomInToCenter(mCurrentExtent, 40, New PointF(CSng(e.X), CSng(e.Y)), PictureBox1.Width, PictureBox1.Height)
+                        mCurrentExtent = mMapEngine.ZoomInToCenter(mCurrentExtent, 40, New PointF(e.X, e.Y), PictureBox1.Width, PictureBox1.Height)
 
                     Case "ZO"
-                        mCurrentExtent = mMapEngine.ZoomOutToCenter(mCurrentExtent, 40, New PointF(CSng(e.X), CSng(e.Y)), PictureBox1.Width, PictureBox1.Height)
+                        mCurrentExtent = mMapEngine.ZoomOutToCenter(mCurrentExtent, 40, New PointF(e.X, e.Y), PictureBox1.Width, PictureBox1.Height)
 
                     Case "PAN"
-                        mCurrentExtent = mMapEngine.CenterAt(mCurrentExtent, New PointF(CSng(e.X), CSng(e.Y)), PictureBox1.Width, PictureBox1.Height)
+                        mCurrentExtent = mMapEngine.CenterAt(mCurrentExtent, New PointF(e.X, e.Y), PictureBox1.Width, PictureBox1.Height)
 
                 End Select
 

@@ -5,7 +5,7 @@ Public Class ZoomingApp
     Private WithEvents mapEngine As New MapSuite.MapEngine
     Private currentExtent As RectangleR
 
-    Private Sub ValueRenderersApp_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub ZoomingApp_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
 
         Dim bmp As New Bitmap(PictureBox1.Width, PictureBox1.Height)
         Dim g As Graphics = Graphics.FromImage(bmp)
