@@ -59,8 +59,8 @@ Public Class ClassBreakRenderersApp
         Dim mLocation As PointR = mMapEngine.ToWorldCoordinate(e.X, e.Y, PictureBox1.Width, PictureBox1.Height)
         ' Panel indexes follow the designer order: DMS, decimal degrees, then pixel position.
         StatusBar1.Panels(0).Text = DecimalDegrees.DecimalDegreesToDMS(mLocation)
-        StatusBar1.Panels(1).Text = "X: " & CStr(mLocation.X) & "  Y: " & CStr(mLocation.Y)
-        StatusBar1.Panels(2).Text = "X: " & CStr(e.X) & "  Y: " & CStr(e.Y)
+        StatusBar1.Panels(1).Text = "X: " & mLocation.X & "  Y: " & mLocation.Y
+        StatusBar1.Panels(2).Text = "X: " & e.X & "  Y: " & e.Y
     End Sub
 
     Private Sub PictureBox1_MouseDown(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles PictureBox1.MouseDown

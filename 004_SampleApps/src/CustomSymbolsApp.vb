@@ -61,7 +61,7 @@ Public Class CustomSymbolsApp
             ' Set the gradient mode, using the path created earlier, and set the colors.
             Dim mPath As New System.Drawing.Drawing2D.GraphicsPath
             mPath.AddPolygon(PointFs)
-            Dim mPathGradientBrush As New System.Drawing.Drawing2D.PathGradientBrush(CType(mPath.PathPoints, PointF()))
+            Dim mPathGradientBrush As New System.Drawing.Drawing2D.PathGradientBrush(mPath.PathPoints)
             mPathGradientBrush.CenterColor = System.Drawing.Color.Pink
             mPathGradientBrush.SurroundColors = mColorArray
 
@@ -101,7 +101,7 @@ Public Class CustomSymbolsApp
         Dim mRectangle As Rectangle = New Rectangle(CInt(PointF.X - 10), CInt(PointF.Y - 10), 20, 20)
         mPath.AddEllipse(mRectangle)
 
-        Dim mPathGradientBrush As New System.Drawing.Drawing2D.PathGradientBrush(CType(mPath.PathPoints, PointF()))
+        Dim mPathGradientBrush As New System.Drawing.Drawing2D.PathGradientBrush(mPath.PathPoints)
 
         ' A fully transparent edge colour makes the yellow centre fade out toward the edge, and
         ' the 0.01 focus scale keeps the solid yellow core very small.

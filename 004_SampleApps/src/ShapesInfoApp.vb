@@ -103,8 +103,8 @@ Public Class ShapesInfoApp
             ' The combo's SelectedIndex is passed as the target unit, so the designer item order
             ' must line up with the library's unit numbering. FormatNumber keeps 2 decimals and
             ' uses the regional defaults for the rest, e.g. 1234.567 shows as "1,234.57".
-            lblArea1.Text = FormatNumber(CType(mShapes(ComboBoxShapes.SelectedIndex + 1), MapSuite.Geometry.BaseAreaShape).Area(MapSuite.Geometry.MapLengthUnits.DecimalDegrees, ComboBoxAreaUnits.SelectedIndex), 2, -2, -2, -2)
-            lblPerimeter1.Text = FormatNumber(CType(mShapes(ComboBoxShapes.SelectedIndex + 1), MapSuite.Geometry.BaseAreaShape).Perimeter(MapSuite.Geometry.MapLengthUnits.DecimalDegrees, ComboBoxLengthUnits.SelectedIndex), 2, -2, -2, -2)
+            lblArea1.Text = FormatNumber(CType(mShapes(ComboBoxShapes.SelectedIndex + 1), MapSuite.Geometry.BaseAreaShape).Area(MapSuite.Geometry.MapLengthUnits.DecimalDegrees, ComboBoxAreaUnits.SelectedIndex), 2, TriState.UseDefault, TriState.UseDefault, TriState.UseDefault)
+            lblPerimeter1.Text = FormatNumber(CType(mShapes(ComboBoxShapes.SelectedIndex + 1), MapSuite.Geometry.BaseAreaShape).Perimeter(MapSuite.Geometry.MapLengthUnits.DecimalDegrees, ComboBoxLengthUnits.SelectedIndex), 2, TriState.UseDefault, TriState.UseDefault, TriState.UseDefault)
             lblLength1.Text = ""
             shapeCentroid = CType(mShapes(ComboBoxShapes.SelectedIndex + 1), MapSuite.Geometry.BaseAreaShape).Centroid(MapSuite.Geometry.MapLengthUnits.DecimalDegrees)
             Dim currentAreaShape As BaseAreaShape = CType(mShapes(ComboBoxShapes.SelectedIndex + 1), BaseAreaShape)
@@ -117,7 +117,7 @@ Public Class ShapesInfoApp
         ElseIf TypeOf mShapes(ComboBoxShapes.SelectedIndex + 1) Is MapSuite.Geometry.BaseLineShape Then
             lblArea1.Text = "0"
             lblPerimeter1.Text = "0"
-            lblLength1.Text = FormatNumber(CType(mShapes(ComboBoxShapes.SelectedIndex + 1), MapSuite.Geometry.BaseLineShape).Length(MapSuite.Geometry.MapLengthUnits.DecimalDegrees, ComboBoxLengthUnits.SelectedIndex), 2, -2, -2, -2)
+            lblLength1.Text = FormatNumber(CType(mShapes(ComboBoxShapes.SelectedIndex + 1), MapSuite.Geometry.BaseLineShape).Length(MapSuite.Geometry.MapLengthUnits.DecimalDegrees, ComboBoxLengthUnits.SelectedIndex), 2, TriState.UseDefault, TriState.UseDefault, TriState.UseDefault)
             ' Line shapes report the envelope centre as their centroid.
             shapeCentroid = CType(mShapes(ComboBoxShapes.SelectedIndex + 1), MapSuite.Geometry.BaseLineShape).Envelope.Center
             Dim currentLineShape As BaseLineShape = CType(mShapes(ComboBoxShapes.SelectedIndex + 1), BaseLineShape)
@@ -130,8 +130,8 @@ Public Class ShapesInfoApp
             lblPerimeter1.Text = "0"
             lblLength1.Text = "0"
             ' A single point has no extent, so the extent labels are blanked.
-            If TypeOf (CType(mShapes(ComboBoxShapes.SelectedIndex + 1), MapSuite.Geometry.BasePointShape)) Is MapSuite.Geometry.PointShape Then
-                shapeCentroid = CType(CType(mShapes(ComboBoxShapes.SelectedIndex + 1), MapSuite.Geometry.BasePointShape), MapSuite.Geometry.PointShape)
+            If TypeOf mShapes(ComboBoxShapes.SelectedIndex + 1) Is MapSuite.Geometry.PointShape Then
+                shapeCentroid = CType(mShapes(ComboBoxShapes.SelectedIndex + 1), MapSuite.Geometry.PointShape)
                 lblMinX.Text = ""
                 lblMaxY.Text = ""
                 lblMaxX.Text = ""
@@ -139,7 +139,7 @@ Public Class ShapesInfoApp
             Else
                 ' Any point shape other than PointShape is cast to MultiPoint. Another subtype
                 ' would throw here.
-                Dim baseMultiPointShape As MultiPoint = CType(CType(mShapes(ComboBoxShapes.SelectedIndex + 1), MapSuite.Geometry.BasePointShape), MultiPoint)
+                Dim baseMultiPointShape As MultiPoint = CType(mShapes(ComboBoxShapes.SelectedIndex + 1), MultiPoint)
                 shapeCentroid = baseMultiPointShape.Centroid
                 lblMinX.Text = DecimalDegrees.DecimalDegreesToDMS(baseMultiPointShape.Envelope.UpperLeftPoint.X)
                 lblMaxY.Text = DecimalDegrees.DecimalDegreesToDMS(baseMultiPointShape.Envelope.UpperLeftPoint.Y)
@@ -208,7 +208,7 @@ Public Class ShapesInfoApp
         Dim wPt As PointR = mMapEngine.ToWorldCoordinate(e.X, e.Y, PictureBox1.Width, PictureBox1.Height)
         StatusBar1.Panels.Item(0).Text = MapSuite.Geometry.DecimalDegrees.DecimalDegreesToDMS(wPt)
         StatusBar1.Panels.Item(1).Text = "X: " & wPt.X & "  Y: " & wPt.Y
-        StatusBar1.Panels.Item(2).Text = "X: " & CStr(e.X) & "  Y: " & CStr(e.Y)
+        StatusBar1.Panels.Item(2).Text = "X: " & e.X & "  Y: " & e.Y
     End Sub
 
     Private Sub PictureBox1_MouseDown(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles PictureBox1.MouseDown
@@ -262,7 +262,7 @@ Public Class ShapesInfoApp
         'Determine Which Button Is Down And Pop Up The Rest ...
         For Each aButton As System.Windows.Forms.ToolBarButton In ToolBar1.Buttons
             ' Compares references, not button text.
-            If Not CType(aButton, Object) Is CType(e.Button, Object) Then
+            If aButton IsNot e.Button Then
                 aButton.Pushed = False
             End If
         Next
