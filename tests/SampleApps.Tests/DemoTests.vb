@@ -1,8 +1,8 @@
 Imports SampleApps
 Imports MapSuite.Geometry
 
-''' <summary>One test a job: each demo opened as the menu opens it, its drawn map read back.</summary>
-Public Class JobTests
+''' <summary>Each demo opened as the menu opens it, its drawn map read back.</summary>
+Public Class DemoTests
 
     <Fact>
     Public Sub StartUpOpensEachDemoAndCloseEndsTheProgram()
