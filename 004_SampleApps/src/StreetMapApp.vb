@@ -38,11 +38,9 @@ Public Class StreetMapApp
         PrepareLayer(New MapSuite.Layer("..\sampledata\usa\austin\austinpoints.shp"))
 
         'Set the full extent for internal use
-        Dim xFE As MapSuite.Geometry.RectangleR
         ' Taken from Layers(3), the rails layer. Reordering or removing a PrepareLayer call above
         ' changes which layer's bounds define the starting view and the Full Extent tool.
-        xFE = mMapEngine.Layers(3).Extent
-        mCurrentExtent = xFE
+        mCurrentExtent = mMapEngine.Layers(3).Extent
 
         mMapEngine.CanvasColor = Color.LightGoldenrodYellow
         DrawMap()
